@@ -441,17 +441,19 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' The result is always True, whatever names are read. If either registry key is missing,
-    ''' OpenSubKey returns Nothing and the next line throws.
+    ''' The result is True whatever names are read. If either registry key is missing, OpenSubKey
+    ''' returns Nothing: the computer is not registered and the result is False.
     ''' </summary>
     Public Function ValidComputerName() As Boolean
         Dim activeName, computerName As String
         Dim activeKey As RegistryKey = Registry.LocalMachine
         Dim nameKey As RegistryKey = Registry.LocalMachine
         activeKey = activeKey.OpenSubKey("SYSTEM\CurrentControlSet\Control\ComputerName\ActiveComputerName")
+        If activeKey Is Nothing Then Return False
         activeName = CStr(activeKey.GetValue("ComputerName"))
         activeKey.Close()
         nameKey = nameKey.OpenSubKey("SYSTEM\CurrentControlSet\Control\ComputerName\ComputerName")
+        If nameKey Is Nothing Then Return False
         computerName = CStr(nameKey.GetValue("ComputerName"))
         nameKey.Close()
         Return True

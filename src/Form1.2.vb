@@ -93,6 +93,17 @@ Partial Public Class Form1
     Dim hScratch14 As Integer = 0
     Dim hScratch15 As Integer = 0
 
+    Dim hRewind1 As Integer = 0
+    Dim hRewind2 As Integer = 0
+    Dim hApplause As Integer = 0
+    Dim hCrowd As Integer = 0
+    Dim hVinyl As Integer = 0
+    Dim hSpeech1 As Integer = 0
+    Dim hSpeech2 As Integer = 0
+    Dim hSpeech3 As Integer = 0
+    Dim hSpeech4 As Integer = 0
+    Dim hSpeech5 As Integer = 0
+
     Dim iApplause As Integer = 0
     Dim iCrowd As Integer = 0
 

@@ -292,7 +292,7 @@ Partial Public Class Form1
         pbDeck1.Size = New Size(135, 85)
         pbDeck1.Location = New Point(75, 380)
         ' The Bitmap path is relative to the current directory, like the plugin paths.
-        pbDeck1.Image = New Bitmap("GIFs\Turntable.gif")
+        pbDeck1.Image = New Bitmap("GIFs/Turntable.gif")
         Me.Controls.Add(pbDeck1)
         ' The turntables are sent behind the other controls and stay hidden until shown elsewhere.
         pbDeck1.SendToBack()
@@ -301,7 +301,7 @@ Partial Public Class Form1
         pbDeck2.BackColor = Color.Transparent
         pbDeck2.Size = New Size(135, 85)
         pbDeck2.Location = New Point(685, 380)
-        pbDeck2.Image = New Bitmap("GIFs\Turntable.gif")
+        pbDeck2.Image = New Bitmap("GIFs/Turntable.gif")
         Me.Controls.Add(pbDeck2)
         pbDeck2.SendToBack()
         pbDeck2.Visible = False
@@ -317,12 +317,12 @@ Partial Public Class Form1
         If LCase(sImage) = "punk.gif" Then
             pb.Size = New Size(200, 190)
             pb.Location = New Point(650, 40)
-            pb.Image = New Bitmap("GIFs\punk_small.gif")
+            pb.Image = New Bitmap("GIFs/punk_small.gif")
         Else
             pb.Size = New Size(200, 200)
             sImage = "mc.gif"
             pb.Location = New Point(645, 25)
-            pb.Image = New Bitmap("GIFs\mc_small.gif")
+            pb.Image = New Bitmap("GIFs/mc_small.gif")
         End If
         pb.Visible = False
         Me.Controls.Add(pb)

@@ -22,16 +22,11 @@ Partial Public Class Form1
     ''' can be tuned without changing the MP3 one.
     ''' </summary>
     Private Const CDSTREAM_ADJUST As Int32 = 262400
-    Private Const BPM_ADJUST As Int32 = 2097152
 
     Private Const SOUND_VOLUME As Int32 = 50
-    Private Const REMIX_VOLUME As Int32 = 65
-    Private Const FAINT_ADJUST As Int32 = 20
     Private Const CROSSFADE_DEFAULT As Int32 = 4
     Private Const FADEIN_ADJUST As Int32 = 30
     Private Const AUDIOCD_ADJUST As String = "Audio CD"
-
-    Private Const TAG_SIZE As Int32 = 41
 
     ''' <summary>
     ''' The three leading line breaks put "Record" on the fourth line of the text; removing them

@@ -3,13 +3,14 @@ Imports Un4seen.Bass.AddOn.Fx
 
 Module Helper
     ''' <summary>
-    ''' Keeps only the text after the last backslash, so "C:\Music\a.wma" gives "a.wma". A path
-    ''' ending in a backslash would leave nothing, so the input comes back unchanged.
+    ''' Keeps only the text after the last backslash or slash, so "C:\Music\a.wma" and
+    ''' "/music/a.wma" give "a.wma". A path ending in a separator would leave nothing, so the input
+    ''' comes back unchanged.
     ''' </summary>
     Public Function getFileName(ByVal f As String) As String
         getFileName = f
-        Do While InStr(getFileName, "\") > 0
-            getFileName = Mid(getFileName, InStr(getFileName, "\") + 1)
+        Do While InStr(getFileName, "\") > 0 Or InStr(getFileName, "/") > 0
+            getFileName = Mid(getFileName, Math.Max(InStr(getFileName, "\"), InStr(getFileName, "/")) + 1)
         Loop
         If Len(getFileName) = 0 Then
             getFileName = f

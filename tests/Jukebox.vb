@@ -1,0 +1,75 @@
+Imports System.Threading
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Starts Form1 as the program does, from the exe's folder, with the splash clicked away and
+''' every message box answered (by the button named in Answer); Dispose closes the window.
+''' </summary>
+Public Class Jukebox
+    Implements IDisposable
+
+    Public Form As Form1
+    Public Messages As New List(Of String)
+    Public SplashStatus As String = ""
+    Public Answer As String = "OK"
+    Public Shared ReadOnly Folder As String = AppDomain.CurrentDomain.BaseDirectory
+    Private WithEvents Closer As New System.Windows.Forms.Timer
+
+    Public Sub New(Optional ByVal settings As String = Nothing)
+        Environment.CurrentDirectory = Folder
+        File.Delete(Path.Combine(Folder, "Settings.ini"))
+        If settings IsNot Nothing Then File.WriteAllText(Path.Combine(Folder, "Settings.ini"), settings)
+        Closer.Interval = 50
+        Closer.Start()
+        Form = New Form1
+        Form.Show()
+        Pump(0.3)
+    End Sub
+
+    Private Sub Closer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Closer.Tick
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            Dim splash As frmSplash = TryCast(f, frmSplash)
+            If splash IsNot Nothing Then
+                SplashStatus = splash.txtStatus.Text
+                splash.bCloseSplash = True
+            ElseIf f.GetType().Name = "MessageBoxForm" Then
+                Dim text As String = CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f))
+                Messages.Add(text)
+                Dim button As Button = f.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = Answer)
+                If button IsNot Nothing Then button.PerformClick() Else f.Close()
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Runs the window's events for a while, as the program's own loop would.
+    ''' </summary>
+    Public Sub Pump(ByVal seconds As Double)
+        Dim until As DateTime = DateTime.Now.AddSeconds(seconds)
+        Do While DateTime.Now < until
+            Application.DoEvents()
+            Thread.Sleep(5)
+        Loop
+    End Sub
+
+    ''' <summary>
+    ''' Runs the window's events until the condition holds; False when it doesn't within the time.
+    ''' </summary>
+    Public Function WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal seconds As Double = 10) As Boolean
+        Dim until As DateTime = DateTime.Now.AddSeconds(seconds)
+        Do Until condition()
+            If DateTime.Now > until Then Return False
+            Application.DoEvents()
+            Thread.Sleep(5)
+        Loop
+        Return True
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Form.Close()
+        Pump(0.1)
+        Closer.Stop()
+        Form.Dispose()
+    End Sub
+End Class
