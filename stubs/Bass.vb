@@ -456,7 +456,8 @@ Namespace Un4seen.Bass
         End Function
 
         ''' <summary>
-        ''' The peaks of the left and right samples of the last 20 ms played, 0 to 32768 each,
+        ''' The peaks of the left and right samples of the last 20 ms played (the first 20 ms at the
+        ''' start), 0 to 32768 each,
         ''' left in the low word and right in the high word; -1 for a bad handle.
         ''' </summary>
         Public Function BASS_ChannelGetLevel(ByVal handle As Integer) As Integer
@@ -465,7 +466,7 @@ Namespace Un4seen.Bass
             Ok()
             If ch.Recording Or ch.State <> 1 Then Return 0
             Dim n As Integer = ch.Source.Rate \ 50
-            Dim w As Single() = ch.Source.Window(CurrentFrame(ch) - n, n)
+            Dim w As Single() = ch.Source.Window(Math.Max(CurrentFrame(ch) - n, 0), n)
             Dim peak(1) As Single
             For i As Integer = 0 To n - 1
                 For c As Integer = 0 To ch.Chans - 1

@@ -66,6 +66,20 @@ Public Class Jukebox
         Return True
     End Function
 
+    ''' <summary>
+    ''' A private field of the form, such as a deck's stream handle.
+    ''' </summary>
+    Public Function Field(ByVal name As String) As Object
+        Return GetType(Form1).GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Form)
+    End Function
+
+    ''' <summary>
+    ''' Runs a control's protected On... method, as the control does for a user's action.
+    ''' </summary>
+    Public Shared Sub Raise(ByVal control As Control, ByVal method As String)
+        control.GetType().GetMethod(method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(control, New Object() {EventArgs.Empty})
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Form.Close()
         Pump(0.1)
