@@ -43,7 +43,11 @@ Namespace Un4seen.Bass
         Private Function GetBlock(ByVal k As Long) As Single()
             Dim b As Single() = Nothing
             If Blocks.TryGetValue(k, b) Then Return b
-            If Blocks.Count >= 256 Then Blocks.Clear()
+            If Blocks.Count >= 256 Then
+                For Each old As Long In New List(Of Long)(Blocks.Keys)
+                    If Math.Abs(old - k) > 16 Then Blocks.Remove(old)
+                Next
+            End If
             If DecodePos <> k * BLOCK Then Seek(k * BLOCK)
             b = New Single(BLOCK * Channels - 1) {}
             Dim got As Integer = 0
@@ -156,22 +160,39 @@ Namespace Un4seen.Bass
 
     Friend Class Mp3Source
         Inherits AudioSource
+        Private file As String
         Private mp As NLayer.MpegFile
+        Private decoded As Long
 
         Public Sub New(ByVal file As String)
+            Me.file = file
             mp = New NLayer.MpegFile(file)
             Rate = mp.SampleRate
             Channels = mp.Channels
-            ' NLayer counts its length and position in bytes of Single samples.
+            ' NLayer counts its length in bytes of Single samples.
             Frames = mp.Length \ (4 * Channels)
         End Sub
 
+        ''' <summary>
+        ''' NLayer's own seeking loses its place in the stream, so this decodes up to the frame,
+        ''' from the start again when it lies behind.
+        ''' </summary>
         Protected Overrides Sub Seek(ByVal frame As Long)
-            mp.Position = frame * 4 * Channels
+            If frame < decoded Then
+                mp.Dispose()
+                mp = New NLayer.MpegFile(file)
+                decoded = 0
+            End If
+            Dim skip(4096 * Channels - 1) As Single
+            Do While decoded < frame
+                If Read(skip, CInt(Math.Min(4096, frame - decoded))) <= 0 Then Exit Do
+            Loop
         End Sub
 
         Protected Overrides Function Read(ByVal buffer As Single(), ByVal count As Integer) As Integer
-            Return mp.ReadSamples(buffer, 0, count * Channels) \ Channels
+            Dim n As Integer = mp.ReadSamples(buffer, 0, count * Channels) \ Channels
+            decoded += n
+            Return n
         End Function
 
         Public Overrides Sub Close()

@@ -594,8 +594,8 @@ Namespace Un4seen.Bass
 
         ''' <summary>
         ''' The tempo of a decode channel's samples between startSec and endSec: an onset envelope
-        ''' (rises in energy every 2.5 ms) and the strongest period of its autocorrelation between 60
-        ''' and 180 beats a minute. 0 when the window lies past the end or holds no beat.
+        ''' (rises of the log level every 2.5 ms) and the strongest period of its autocorrelation,
+        ''' between 60 and 180 beats a minute. 0 when the window lies past the end or holds no beat.
         ''' </summary>
         Public Function BASS_FX_BPM_DecodeGet(ByVal handle As Integer, ByVal startSec As Double, ByVal endSec As Double, ByVal minMaxBPM As Integer, ByVal flags As Integer, ByVal proc As IntPtr) As Single
             Dim ch As Channel = GetChannel(handle)
@@ -619,7 +619,8 @@ Namespace Un4seen.Bass
                 For i As Integer = h * hop * ch.Chans To (h + 1) * hop * ch.Chans - 1
                     energy += w(i) * w(i)
                 Next
-                onset(h) = Math.Max(0, energy - prev)
+                energy = Math.Log(0.0001 + Math.Sqrt(energy / (hop * ch.Chans)))
+                If h > 0 Then onset(h) = Math.Max(0, energy - prev)
                 prev = energy
             Next
             Dim minLag As Integer = CInt(Math.Floor(60 * 400 / maxBpm))

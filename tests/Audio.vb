@@ -14,12 +14,15 @@ Public Module Audio
     End Function
 
     ''' <summary>
-    ''' A sine tone (silence for freq 0) of the given length.
+    ''' Sine tones (440 Hz when none is given, silence for 0 Hz) of the given length.
     ''' </summary>
-    Public Function Tone(ByVal file As String, ByVal seconds As Double, Optional ByVal freq As Double = 440) As String
+    Public Function Tone(ByVal file As String, ByVal seconds As Double, ByVal ParamArray freqs As Double()) As String
+        If freqs.Length = 0 Then freqs = {440}
         Dim samples(CInt(seconds * RATE) - 1) As Single
         For i As Integer = 0 To samples.Length - 1
-            samples(i) = CSng(0.5 * Math.Sin(2 * Math.PI * freq * i / RATE))
+            For Each freq As Double In freqs
+                samples(i) += CSng(0.4 * Math.Sin(2 * Math.PI * freq * i / RATE))
+            Next
         Next
         Return Save(file, samples)
     End Function

@@ -70,7 +70,7 @@ Public Class Jukebox
     ''' A private field of the form, such as a deck's stream handle.
     ''' </summary>
     Public Function Field(ByVal name As String) As Object
-        Return GetType(Form1).GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Form)
+        Return GetType(Form1).GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).GetValue(Form)
     End Function
 
     ''' <summary>

@@ -15,7 +15,7 @@ Public Class PlaybackTests
     Private Shared Function Folder(ByVal ParamArray tracks As Double()) As String
         Dim dir As String = Audio.NewFolder()
         For i As Integer = 0 To tracks.Length - 1
-            Audio.Tone(Path.Combine(dir, ChrW(97 + i) & ".mp3"), Math.Abs(tracks(i)), If(tracks(i) < 0, 0, 440))
+            Audio.Tone(Path.Combine(dir, ChrW(97 + i) & ".ogg"), Math.Abs(tracks(i)), If(tracks(i) < 0, 0, 440))
         Next
         Return dir
     End Function
