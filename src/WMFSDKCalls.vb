@@ -18,12 +18,13 @@ Public Class WMFSDKCalls
         Dim headerInfo As WMFSDKWrapper.IWMHeaderInfo3
         Dim mfi As New MusicFileInfo
         Dim hr As UInteger = WMFSDKWrapper.WMFSDKFunctions.WMCreateEditor(metadataEditor)
-        ' A zero HRESULT means success. Every later step runs only on zero.
-        success = Convert.ToInt32(hr)
+        ' A zero HRESULT means success. Every later step runs only on zero. Failure codes lie
+        ' above Int32's range, so only whether it is zero is kept.
+        success = If(hr = 0, 0, 1)
         Dim pType As WMFSDKWrapper.WMT_ATTR_DATATYPE
         If success = 0 Then
             hr = metadataEditor.Open(filename)
-            success = Convert.ToInt32(hr)
+            success = If(hr = 0, 0, 1)
             If success = 0 Then
                 headerInfo = CType(metadataEditor, WMFSDKWrapper.IWMHeaderInfo3)
                 ' Get Bitrate
