@@ -339,7 +339,7 @@ Partial Public Class Form1
         If hDeck1 = 0 And hDeck2 = 0 Then Exit Sub
         AppendLog("btnAmazon_Click()")
         Dim p As New System.Diagnostics.Process
-        p.StartInfo.FileName = "C:\Program Files\Internet Explorer\iexplore.exe"
+        p.StartInfo.FileName = Helper.Browser("C:\Program Files\Internet Explorer\iexplore.exe")
         If Not hDeck1 = 0 Then
             ' Adding "" turns a Nothing artist into an empty string, because EscapeDataString
             ' throws on Nothing. Spaces are sent as %20.
@@ -360,7 +360,7 @@ Partial Public Class Form1
         AppendLog("btnLastFM_Click()")
         Dim p As System.Diagnostics.Process
         p = New System.Diagnostics.Process
-        p.StartInfo.FileName = "C:\Program Files\Internet Explorer\iexplore.exe"
+        p.StartInfo.FileName = Helper.Browser("C:\Program Files\Internet Explorer\iexplore.exe")
         If Not hDeck1 = 0 Then
             p.StartInfo.Arguments = "http://last.fm/music/" & Uri.EscapeDataString(LCase(sArtist1) & "")
         Else
@@ -375,7 +375,7 @@ Partial Public Class Form1
         If hDeck1 = 0 And hDeck2 = 0 Then Exit Sub
         AppendLog("btnRateYourMusic_Click")
         Dim p As New Process
-        p.StartInfo.FileName = "C:\Program Files\Internet Explorer\iexplore.exe"
+        p.StartInfo.FileName = Helper.Browser("C:\Program Files\Internet Explorer\iexplore.exe")
         If hDeck1 <> 0 Then
             ' Spaces become underscores before escaping, so "Pink Floyd" becomes "pink_floyd".
             p.StartInfo.Arguments = "http://rateyourmusic.com/artist/" & Uri.EscapeDataString(LCase(Replace(sArtist1, " ", "_")) & "")
@@ -391,7 +391,7 @@ Partial Public Class Form1
         If hDeck1 = 0 And hDeck2 = 0 Then Exit Sub
         AppendLog("btnRollingStone_Click")
         Dim p As New Process
-        p.StartInfo.FileName = "C:\Program Files\Internet Explorer\iexplore.exe"
+        p.StartInfo.FileName = Helper.Browser("C:\Program Files\Internet Explorer\iexplore.exe")
         If hDeck1 <> 0 Then
             ' Spaces are removed before escaping, so "Pink Floyd" gives
             ' ".../artists/pinkfloyd/discography".
@@ -409,7 +409,7 @@ Partial Public Class Form1
         AppendLog("btnLyricsFreak_Click")
         Dim q As String
         Dim p As New Process
-        p.StartInfo.FileName = "C:\Program Files\Internet Explorer\iexplore.exe"
+        p.StartInfo.FileName = Helper.Browser("C:\Program Files\Internet Explorer\iexplore.exe")
         If hDeck1 <> 0 Then
             ' The first letter keeps its case and becomes its own path segment. "Pink Floyd" gives
             ' "/P/pink%20floyd". An empty artist gives an empty segment.
@@ -428,7 +428,7 @@ Partial Public Class Form1
         If hDeck1 = 0 And hDeck2 = 0 Then Exit Sub
         AppendLog("btnCoversProject_Click")
         Dim p As New System.Diagnostics.Process
-        p.StartInfo.FileName = "C:\Program Files\Internet Explorer\iexplore.exe"
+        p.StartInfo.FileName = Helper.Browser("C:\Program Files\Internet Explorer\iexplore.exe")
         If hDeck1 <> 0 Then
             p.StartInfo.Arguments = "http://www.coversproject.com/artist/" & Uri.EscapeDataString(LCase(sArtist1) & "")
         Else

@@ -40,8 +40,11 @@ Partial Public Class Form1
         Dim MANUAL_APP As New Process()
         AppendLog("mnuManual_Click()")
         ' BaseDirectory ends with a separator. Shell execute opens the file with whatever program
-        ' is associated with .rtf.
-        MANUAL_APP.StartInfo.FileName = AppDomain.CurrentDomain.BaseDirectory & "Manual.rtf"
+        ' is associated with .rtf, or in the browser that BROWSER names.
+        MANUAL_APP.StartInfo.FileName = Helper.Browser(AppDomain.CurrentDomain.BaseDirectory & "Manual.rtf")
+        If MANUAL_APP.StartInfo.FileName <> AppDomain.CurrentDomain.BaseDirectory & "Manual.rtf" Then
+            MANUAL_APP.StartInfo.Arguments = AppDomain.CurrentDomain.BaseDirectory & "Manual.rtf"
+        End If
         MANUAL_APP.StartInfo.UseShellExecute = True
         MANUAL_APP.StartInfo.ErrorDialog = False
         MANUAL_APP.StartInfo.WindowStyle = ProcessWindowStyle.Normal

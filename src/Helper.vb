@@ -16,6 +16,14 @@ Module Helper
             getFileName = f
         End If
     End Function
+    ''' <summary>
+    ''' The program that opens web pages: the one that the environment variable BROWSER names, or
+    ''' the given one when it is unset.
+    ''' </summary>
+    Public Function Browser(ByVal otherwise As String) As String
+        Browser = Environ("BROWSER")
+        If Len(Browser) = 0 Then Browser = otherwise
+    End Function
     'Returns the bass formatted version of the -color name-
     'Or if nothing color specified then a color dialog appears
     Public Function GetColour(ByVal c As String) As String
