@@ -225,6 +225,8 @@ Partial Public Class Form1
         Dim sShortName As String
         'Click next/prev, or play new track?
         If mnuArtwork.Checked = False Or pb.Visible = True Then Exit Sub
+        ' A CD track's folder is only its drive, ":\" when the drive has no letter: no artwork.
+        If Len(dir) <> 0 And Not Directory.Exists(dir) Then Exit Sub
         If Len(dir) <> 0 Then
             'Find artwork to go in the window
             ReDim sArtwork(0)

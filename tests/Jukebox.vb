@@ -13,6 +13,7 @@ Public Class Jukebox
     Public Messages As New List(Of String)
     Public SplashStatus As String = ""
     Public Answer As String = "OK"
+    Public DialogFile As String = ""
     Public Shared ReadOnly Folder As String = AppDomain.CurrentDomain.BaseDirectory
     Private WithEvents Closer As New System.Windows.Forms.Timer
 
@@ -33,6 +34,18 @@ Public Class Jukebox
             If splash IsNot Nothing Then
                 SplashStatus = splash.txtStatus.Text
                 splash.bCloseSplash = True
+            ElseIf f.GetType().Name = "DialogForm" AndAlso f.Visible Then
+                ' A file dialog: the file's name is typed in and Open (or Save) pressed.
+                Dim all As New List(Of Control)
+                Dim walk As Action(Of Control) = Sub(c)
+                                                     all.Add(c)
+                                                     For Each child As Control In c.Controls
+                                                         walk(child)
+                                                     Next
+                                                 End Sub
+                walk(f)
+                all.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = DialogFile
+                all.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
             ElseIf f.GetType().Name = "MessageBoxForm" Then
                 Dim text As String = CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f))
                 Messages.Add(text)
