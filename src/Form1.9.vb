@@ -541,7 +541,8 @@ Partial Public Class Form1
             sPath = dir & "."
         End If
 
-        If Len(FileSystem.Dir(sPath)) = 0 Then
+        ' Dir finds no "." entry in an empty folder under Mono, so the folder itself is tested.
+        If Not Directory.Exists(sPath) Then
             ' This message is returned even when warn is True. No message box is shown for a
             ' missing folder.
             AddFolder = "Folder does not exist - " & dir

@@ -39,9 +39,9 @@ Partial Public Class frmSplash
                 If Strings.Left(sRecord, 7) = "SPLASH=" Then
                     sRecord = LCase(Mid$(sRecord, 8))
                     If Len(sRecord) >= 0 Then
-                        ' The name is kept only if that file exists under GIFS in the program
+                        ' The name is kept only if that file exists under GIFs in the program
                         ' folder.
-                        If Len(Dir$(AppDomain.CurrentDomain.BaseDirectory & "GIFS\" & sRecord)) > 0 Then
+                        If Len(Dir$(AppDomain.CurrentDomain.BaseDirectory & "GIFs\" & sRecord)) > 0 Then
                             sImage = sRecord
                         End If
                     End If

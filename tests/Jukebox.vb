@@ -12,6 +12,7 @@ Public Class Jukebox
     Public Form As Form1
     Public Messages As New List(Of String)
     Public SplashStatus As String = ""
+    Public SplashImage As String = ""
     Public Answer As String = "OK"
     Public DialogFile As String = ""
     Public Shared ReadOnly Folder As String = AppDomain.CurrentDomain.BaseDirectory
@@ -21,6 +22,7 @@ Public Class Jukebox
         Environment.CurrentDirectory = Folder
         File.Delete(Path.Combine(Folder, "Settings.ini"))
         If settings IsNot Nothing Then File.WriteAllText(Path.Combine(Folder, "Settings.ini"), settings)
+        AddHandler Application.ThreadException, AddressOf Failed
         Closer.Interval = 50
         Closer.Start()
         Form = New Form1
@@ -28,11 +30,21 @@ Public Class Jukebox
         Pump(0.3)
     End Sub
 
+    ''' <summary>
+    ''' An exception in one of the window's handlers, which the message loop would show.
+    ''' </summary>
+    Public Errors As New List(Of Exception)
+
+    Private Sub Failed(ByVal sender As Object, ByVal e As Threading.ThreadExceptionEventArgs)
+        Errors.Add(e.Exception)
+    End Sub
+
     Private Sub Closer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Closer.Tick
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             Dim splash As frmSplash = TryCast(f, frmSplash)
             If splash IsNot Nothing Then
                 SplashStatus = splash.txtStatus.Text
+                SplashImage = splash.sImage
                 splash.bCloseSplash = True
             ElseIf f.GetType().Name = "DialogForm" AndAlso f.Visible Then
                 ' A file dialog: the file's name is typed in and Open (or Save) pressed.
@@ -89,8 +101,8 @@ Public Class Jukebox
     ''' <summary>
     ''' Runs a control's protected On... method, as the control does for a user's action.
     ''' </summary>
-    Public Shared Sub Raise(ByVal control As Control, ByVal method As String)
-        control.GetType().GetMethod(method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(control, New Object() {EventArgs.Empty})
+    Public Shared Sub Raise(ByVal control As Control, ByVal method As String, Optional ByVal args As EventArgs = Nothing)
+        control.GetType().GetMethod(method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(control, New Object() {If(args, EventArgs.Empty)})
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -98,5 +110,7 @@ Public Class Jukebox
         Pump(0.1)
         Closer.Stop()
         Form.Dispose()
+        RemoveHandler Application.ThreadException, AddressOf Failed
+        Assert.Empty(Errors)
     End Sub
 End Class

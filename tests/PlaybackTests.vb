@@ -54,9 +54,9 @@ Public Class PlaybackTests
             app.Form.FaderValueBar.Value = 1
             app.Form.btnCrossFade.PerformClick()
             ' a ends after 3 s: the crossfade starts with 2 s left.
-            Assert.True(app.WaitFor(Function() app.Form.GroupBox2.Text = "[  Virtual Deck 2 - playing  ]", 3))
+            Assert.True(app.WaitFor(Function() app.Form.Mp3Tag2.Text.StartsWith("b.ogg") And app.Form.GroupBox2.Text = "[  Virtual Deck 2 - playing  ]", 3))
             ' b is silent: once in its last 20 s it hands over to c, long before its end.
-            Assert.True(app.WaitFor(Function() app.Form.GroupBox1.Text = "[  Virtual Deck 1 - playing  ]", 5))
+            Assert.True(app.WaitFor(Function() app.Form.Mp3Tag1.Text.StartsWith("c.ogg") And app.Form.GroupBox1.Text = "[  Virtual Deck 1 - playing  ]", 5))
             Assert.True(app.WaitFor(Function() app.Form.GroupBox2.Text = "[  Virtual Deck 2  ]", 3))
             Assert.InRange(Seconds(app.Form.End1.Text), 24, 30)
         End Using
