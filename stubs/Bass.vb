@@ -634,7 +634,12 @@ Namespace Un4seen.Bass
                 Next
                 If lag >= minLag And lag <= maxLag AndAlso corr(lag) > corr(best) Then best = lag
             Next
-            If best = 0 OrElse corr(best) <= 0 Then Return 0
+            ' No beat: the peak doesn't stand out from the lags around it (a steady tone, noise).
+            Dim mean As Double = 0
+            For lag As Integer = minLag To maxLag
+                mean += corr(lag) / (maxLag - minLag + 1)
+            Next
+            If best = 0 OrElse corr(best) <= 3 * mean Then Return 0
             ' A parabola through the peak and its neighbours places it between two lags.
             Dim a As Double = corr(best - 1), b As Double = corr(best), c As Double = corr(best + 1)
             Dim shift As Double = 0

@@ -15,6 +15,9 @@ Public Class MeasureTests
             app.Form.btnCrossFade.PerformClick()
             Assert.True(app.Form.BPM1.Visible)
             Assert.InRange(Val(app.Form.BPM1.Text), 124, 128)
+            app.Form.mnuBPM.PerformClick()
+            Assert.False(app.Form.BPM1.Visible)
+            Assert.Equal("", app.Form.BPM1.Text)
         End Using
     End Sub
 
@@ -76,12 +79,14 @@ Public Class MeasureTests
     End Sub
 
     <Fact>
-    Public Sub NoTempoPastTheEndAndNoTagWhereTheFileHasNone()
+    Public Sub NoTempoPastTheEndOrWithoutABeatAndNoTagWhereTheFileHasNone()
         Bass.BASS_Init(-1, 44100, 0, 0, 0)
         Try
             Dim h As Integer = Bass.BASS_StreamCreateFile(0, Audio.Clicks(Path.Combine(Audio.NewFolder(), "c.ogg"), 10, 120), 0, 0, &H200000)
             Assert.InRange(Bass.BASS_FX_BPM_DecodeGet(h, 2, 8, 0, 0, IntPtr.Zero), 118, 122)
             Assert.Equal(0, Bass.BASS_FX_BPM_DecodeGet(h, 15, 18, 0, 0, IntPtr.Zero))
+            Dim tone As Integer = Bass.BASS_StreamCreateFile(0, Audio.Tone(Path.Combine(Audio.NewFolder(), "t.ogg"), 6), 0, 0, &H200000)
+            Assert.Equal(0, Bass.BASS_FX_BPM_DecodeGet(tone, 2, 5, 0, 0, IntPtr.Zero))
             Assert.Equal("", Runtime.InteropServices.Marshal.PtrToStringAnsi(Bass.TAGS_Read(h, "%ARTI")))
         Finally
             Bass.BASS_Free()

@@ -164,9 +164,18 @@ Public Class TreeTests
             app.Form.mnuSortMusic.PerformClick()
             Assert.Equal("a.ogg", folder.Nodes(0).Text)
 
+            Assert.False(folder.IsExpanded)
+            app.Form.mnuMoveTree.PerformClick()
             app.Form.btnCrossFade.PerformClick()
+            Assert.True(folder.IsExpanded)                ' moved to the playing track
             Assert.True(app.Form.pArtwork.Visible)
             Assert.NotNull(app.Form.pArtwork.Image)
+            app.Form.mnuPunk.PerformClick()
+            app.Form.btnCrossFade.PerformClick()          ' the crossfade shows the punk picture
+            Assert.True(app.Form.pb.Visible)
+            Assert.Equal(New Size(200, 190), app.Form.pb.Size)
+            app.Form.mnuMC.PerformClick()
+            Assert.Equal(New Size(200, 200), app.Form.pb.Size)
             Assert.Equal(608, app.Form.TreeView1.Width)
             app.Form.mnuArtwork.PerformClick()
             Assert.False(app.Form.pArtwork.Visible)
