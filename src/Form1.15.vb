@@ -41,10 +41,9 @@ Partial Public Class Form1
         AppendLog("mnuManual_Click()")
         ' BaseDirectory ends with a separator. Shell execute opens the file with whatever program
         ' is associated with .rtf, or in the browser that BROWSER names.
-        MANUAL_APP.StartInfo.FileName = Helper.Browser(AppDomain.CurrentDomain.BaseDirectory & "Manual.rtf")
-        If MANUAL_APP.StartInfo.FileName <> AppDomain.CurrentDomain.BaseDirectory & "Manual.rtf" Then
-            MANUAL_APP.StartInfo.Arguments = AppDomain.CurrentDomain.BaseDirectory & "Manual.rtf"
-        End If
+        Dim manual As String = AppDomain.CurrentDomain.BaseDirectory & "Manual.rtf"
+        MANUAL_APP.StartInfo.FileName = Helper.Browser(manual)
+        If MANUAL_APP.StartInfo.FileName <> manual Then MANUAL_APP.StartInfo.Arguments = manual
         MANUAL_APP.StartInfo.UseShellExecute = True
         MANUAL_APP.StartInfo.ErrorDialog = False
         MANUAL_APP.StartInfo.WindowStyle = ProcessWindowStyle.Normal
