@@ -331,7 +331,7 @@ Namespace Un4seen.Bass
             If ch Is Nothing Then Return -1
             Ok()
             If ch.Recording Then Return ch.FramesRead * ch.BytesPerFrame
-            Return CLng(Math.Floor(PositionAt(ch, OutputTime()))) * ch.BytesPerFrame
+            Return CurrentFrame(ch) * ch.BytesPerFrame
         End Function
 
         ''' <summary>

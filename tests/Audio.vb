@@ -44,6 +44,20 @@ Public Module Audio
         Return Save(file, samples)
     End Function
 
+    ''' <summary>
+    ''' Writes the artist and the given tags (an empty one, or year 0, is left out) into the file.
+    ''' </summary>
+    Public Function Tagged(ByVal file As String, ByVal artist As String, Optional ByVal title As String = "", Optional ByVal album As String = "", Optional ByVal year As Integer = 0) As String
+        Using f As TagLib.File = TagLib.File.Create(file)
+            f.Tag.Performers = {artist}
+            If title <> "" Then f.Tag.Title = title
+            If album <> "" Then f.Tag.Album = album
+            If year > 0 Then f.Tag.Year = CUInt(year)
+            f.Save()
+        End Using
+        Return file
+    End Function
+
     Private Function Save(ByVal file As String, ByVal samples As Single()) As String
         Dim wav As String = If(file.EndsWith(".wav"), file, file & ".wav")
         Using w As New BinaryWriter(System.IO.File.Create(wav))

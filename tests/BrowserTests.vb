@@ -8,10 +8,7 @@ Public Class BrowserTests
         Dim log As String = Path.Combine(Jukebox.Folder, "browser.log")
         File.Delete(log)
         Dim dir As String = Audio.NewFolder()
-        Using f As TagLib.File = TagLib.File.Create(Audio.Tone(Path.Combine(dir, "song.ogg"), 25))
-            f.Tag.Performers = {"Pink Floyd"}
-            f.Save()
-        End Using
+        Audio.Tagged(Audio.Tone(Path.Combine(dir, "song.ogg"), 25), "Pink Floyd")
         Environment.SetEnvironmentVariable("BROWSER", Path.Combine(Jukebox.Folder, "Browser.exe"))
         Try
             Using app As New Jukebox()

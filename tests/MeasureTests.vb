@@ -39,13 +39,13 @@ Public Class MeasureTests
 
     <Fact>
     Public Sub ShoutsPlayTheVoiceLoopsOnLoudBeats()
+        Dim remixes As String() = {"hRemix01", "hRemix02", "hRemix03", "hRemix04"}
         Dim dir As String = Audio.NewFolder()
         Audio.Tone(Path.Combine(dir, "bass.ogg"), 20, 86)       ' bin 1: band 0
         Using app As New Jukebox()
             app.Form.AddFolder(dir, True)
             app.Form.btnRemix11.PerformClick()
             app.Form.btnCrossFade.PerformClick()
-            Dim remixes As String() = {"hRemix01", "hRemix02", "hRemix03", "hRemix04"}
             app.Pump(1.5)
             Assert.DoesNotContain(remixes, Function(h) Bass.BASS_ChannelIsActive(CInt(app.Field(h))) = 1)   ' no beat in the mids
         End Using
@@ -55,7 +55,6 @@ Public Class MeasureTests
             app.Form.AddFolder(dir, True)
             app.Form.btnRemix11.PerformClick()
             app.Form.btnCrossFade.PerformClick()
-            Dim remixes As String() = {"hRemix01", "hRemix02", "hRemix03", "hRemix04"}
             Assert.True(app.WaitFor(Function() remixes.Any(Function(h) Bass.BASS_ChannelIsActive(CInt(app.Field(h))) = 1), 3))
         End Using
     End Sub
@@ -63,13 +62,7 @@ Public Class MeasureTests
     <Fact>
     Public Sub AnOggTracksTagsShowInTheDeckInfoAndGiveTheArtist()
         Dim dir As String = Audio.NewFolder()
-        Dim file As String = Audio.Tone(Path.Combine(dir, "song.ogg"), 5)
-        Using f As TagLib.File = TagLib.File.Create(file)
-            f.Tag.Performers = {"Pink Floyd"}
-            f.Tag.Title = "Time"
-            f.Tag.Year = 1973
-            f.Save()
-        End Using
+        Audio.Tagged(Audio.Tone(Path.Combine(dir, "song.ogg"), 5), "Pink Floyd", "Time", year:=1973)
         Using app As New Jukebox()
             app.Form.AddFolder(dir, True)
             app.Form.btnCrossFade.PerformClick()

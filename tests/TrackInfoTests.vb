@@ -6,14 +6,7 @@ Public Class TrackInfoTests
     <Fact>
     Public Sub AQueuedMp3ShowsItsTagsDurationAndBitRateOrItsNameFirst()
         Dim dir As String = Audio.NewFolder()
-        Dim tagged As String = Audio.Tone(Path.Combine(dir, "a.mp3"), 25)
-        Using f As TagLib.File = TagLib.File.Create(tagged)
-            f.Tag.Performers = {"Pink Floyd"}
-            f.Tag.Title = "Money"
-            f.Tag.Album = "The Dark Side of the Moon"
-            f.Tag.Year = 1973
-            f.Save()
-        End Using
+        Audio.Tagged(Audio.Tone(Path.Combine(dir, "a.mp3"), 25), "Pink Floyd", "Money", "The Dark Side of the Moon", 1973)
         Audio.Tone(Path.Combine(dir, "b.mp3"), 25)
         Using app As New Jukebox()
             app.Form.AddFolder(dir, True)
