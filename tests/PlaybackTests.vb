@@ -48,6 +48,20 @@ Public Class PlaybackTests
     End Sub
 
     <Fact>
+    Public Sub AStereoMp3At22kHzPlaysForItsWholeLength()
+        Dim dir As String = Audio.NewFolder()
+        Dim wav As String = Audio.Tone(Path.Combine(Audio.NewFolder(), "t.wav"), 10)
+        Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("sox", """" & wav & """ -r 22050 -c 2 """ & Path.Combine(dir, "t.mp3") & """") With {.UseShellExecute = False}).WaitForExit()
+        Using app As New Jukebox()
+            app.Form.AddFolder(dir, True)
+            app.Form.btnCrossFade.PerformClick()
+            Assert.Equal("[  Virtual Deck 1 - playing  ]", app.Form.GroupBox1.Text)
+            app.Pump(1)
+            Assert.InRange(Seconds(app.Form.End1.Text), 8, 9)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub CrossfadesNearTheEndAndEarlyWhenTheEndIsFaint()
         Using app As New Jukebox()
             app.Form.AddFolder(Folder(3, -22, 30), True)
