@@ -249,7 +249,7 @@ Partial Public Class Form1
         Me.End1.ImageAlign = System.Drawing.ContentAlignment.TopRight
         Me.End1.Location = New System.Drawing.Point(176, 275)
         Me.End1.Name = "End1"
-        Me.End1.Size = New System.Drawing.Size(64, 16)
+        Me.End1.Size = New System.Drawing.Size(64, 17)
         Me.End1.TabIndex = 10
         Me.End1.Text = "End1"
         Me.End1.TextAlign = System.Drawing.ContentAlignment.TopRight
@@ -260,7 +260,7 @@ Partial Public Class Form1
         Me.Start1.ImageAlign = System.Drawing.ContentAlignment.TopLeft
         Me.Start1.Location = New System.Drawing.Point(16, 275)
         Me.Start1.Name = "Start1"
-        Me.Start1.Size = New System.Drawing.Size(56, 16)
+        Me.Start1.Size = New System.Drawing.Size(56, 17)
         Me.Start1.TabIndex = 9
         Me.Start1.Text = "Start1"
         '
@@ -527,7 +527,7 @@ Partial Public Class Form1
         Me.End2.ImageAlign = System.Drawing.ContentAlignment.TopRight
         Me.End2.Location = New System.Drawing.Point(184, 275)
         Me.End2.Name = "End2"
-        Me.End2.Size = New System.Drawing.Size(56, 16)
+        Me.End2.Size = New System.Drawing.Size(56, 17)
         Me.End2.TabIndex = 11
         Me.End2.Text = "End2"
         Me.End2.TextAlign = System.Drawing.ContentAlignment.TopRight
@@ -538,7 +538,7 @@ Partial Public Class Form1
         Me.Start2.ImageAlign = System.Drawing.ContentAlignment.TopLeft
         Me.Start2.Location = New System.Drawing.Point(16, 275)
         Me.Start2.Name = "Start2"
-        Me.Start2.Size = New System.Drawing.Size(64, 16)
+        Me.Start2.Size = New System.Drawing.Size(64, 17)
         Me.Start2.TabIndex = 10
         Me.Start2.Text = "Start2"
         '
