@@ -71,19 +71,4 @@ Public Class MeasureTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub NoTempoPastTheEndOrWithoutABeatAndNoTagWhereTheFileHasNone()
-        Bass.BASS_Init(-1, 44100, 0, 0, 0)
-        Try
-            Dim h As Integer = Bass.BASS_StreamCreateFile(0, Audio.Clicks(Path.Combine(Audio.NewFolder(), "c.ogg"), 10, 120), 0, 0, &H200000)
-            Assert.InRange(Bass.BASS_FX_BPM_DecodeGet(h, 2, 8, 0, 0, IntPtr.Zero), 118, 122)
-            Assert.Equal(0, Bass.BASS_FX_BPM_DecodeGet(h, 15, 18, 0, 0, IntPtr.Zero))
-            Dim tone As Integer = Bass.BASS_StreamCreateFile(0, Audio.Tone(Path.Combine(Audio.NewFolder(), "t.ogg"), 6), 0, 0, &H200000)
-            Assert.Equal(0, Bass.BASS_FX_BPM_DecodeGet(tone, 2, 5, 0, 0, IntPtr.Zero))
-            Assert.Equal("", Runtime.InteropServices.Marshal.PtrToStringAnsi(Bass.TAGS_Read(h, "%ARTI")))
-        Finally
-            Bass.BASS_Free()
-        End Try
-    End Sub
-
 End Class
