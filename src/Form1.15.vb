@@ -18,7 +18,7 @@ Partial Public Class Form1
         sImage = "mc.gif"
         pb.Size = New Size(200, 200)
         pb.Location = New Point(645, 25)
-        pb.Image = New Bitmap("GIFs/mc_small.gif")
+        pb.Image = New Bitmap(AppDomain.CurrentDomain.BaseDirectory & "GIFs/mc_small.gif")
     End Sub
 
     Private Sub mnuPunk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPunk.Click
@@ -28,7 +28,7 @@ Partial Public Class Form1
         sImage = "punk.gif"
         pb.Size = New Size(200, 190)
         pb.Location = New Point(650, 40)
-        pb.Image = New Bitmap("GIFs/punk_small.gif")
+        pb.Image = New Bitmap(AppDomain.CurrentDomain.BaseDirectory & "GIFs/punk_small.gif")
     End Sub
 
     Private Sub mnuAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAbout.Click

@@ -146,16 +146,14 @@ Partial Public Class Form1
         ' setup the VolumeReplayGain plugin
         bass_wadsp = Bass.BASS_WADSP_Load(System.AppDomain.CurrentDomain.BaseDirectory & "plugins\dsp_vr.dll", 50, 50, 100, 100, 0)
 
-        ' This relative path is resolved against the current directory, not BaseDirectory like the
-        ' dsp_vr.dll path above, so the program depends on being started from its own folder.
-        sTmp = "BASS Dlls\bass_cd.dll"
+        sTmp = System.AppDomain.CurrentDomain.BaseDirectory & "BASS Dlls\bass_cd.dll"
         If Bass.BASS_PluginLoad(sTmp, 0) = 0 Then
             AppendLog("BASS_PluginLoad 'BASS Dlls\bass_cd.dll' error - " & CStr(Bass.BASS_ErrorGetCode))
             MsgBox("BASS_PluginLoad 'BASS Dlls\bass_cd.dll' error=" & CInt(Bass.BASS_ErrorGetCode), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, sTitle)
             Exit Sub
         End If
 
-        sTmp = "BASS Dlls\bass_wma.dll"
+        sTmp = System.AppDomain.CurrentDomain.BaseDirectory & "BASS Dlls\bass_wma.dll"
         If Bass.BASS_PluginLoad(sTmp, 0) = 0 Then
             AppendLog("BASS_PluginLoad 'BASS Dlls\bass_wma.dll' error - " & CStr(Bass.BASS_ErrorGetCode))
             MsgBox("BASS_PluginLoad 'BASS Dlls\bass_wma.dll' error=" & CInt(Bass.BASS_ErrorGetCode), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, sTitle)
@@ -291,8 +289,7 @@ Partial Public Class Form1
         pbDeck1.BackColor = Color.Transparent
         pbDeck1.Size = New Size(135, 85)
         pbDeck1.Location = New Point(75, 380)
-        ' The Bitmap path is relative to the current directory, like the plugin paths.
-        pbDeck1.Image = New Bitmap("GIFs/Turntable.gif")
+        pbDeck1.Image = New Bitmap(AppDomain.CurrentDomain.BaseDirectory & "GIFs/Turntable.gif")
         Me.Controls.Add(pbDeck1)
         ' The turntables are sent behind the other controls and stay hidden until shown elsewhere.
         pbDeck1.SendToBack()
@@ -301,7 +298,7 @@ Partial Public Class Form1
         pbDeck2.BackColor = Color.Transparent
         pbDeck2.Size = New Size(135, 85)
         pbDeck2.Location = New Point(685, 380)
-        pbDeck2.Image = New Bitmap("GIFs/Turntable.gif")
+        pbDeck2.Image = New Bitmap(AppDomain.CurrentDomain.BaseDirectory & "GIFs/Turntable.gif")
         Me.Controls.Add(pbDeck2)
         pbDeck2.SendToBack()
         pbDeck2.Visible = False
@@ -317,12 +314,12 @@ Partial Public Class Form1
         If LCase(sImage) = "punk.gif" Then
             pb.Size = New Size(200, 190)
             pb.Location = New Point(650, 40)
-            pb.Image = New Bitmap("GIFs/punk_small.gif")
+            pb.Image = New Bitmap(AppDomain.CurrentDomain.BaseDirectory & "GIFs/punk_small.gif")
         Else
             pb.Size = New Size(200, 200)
             sImage = "mc.gif"
             pb.Location = New Point(645, 25)
-            pb.Image = New Bitmap("GIFs/mc_small.gif")
+            pb.Image = New Bitmap(AppDomain.CurrentDomain.BaseDirectory & "GIFs/mc_small.gif")
         End If
         pb.Visible = False
         Me.Controls.Add(pb)

@@ -55,12 +55,12 @@ Partial Public Class frmSplash
         If sImage = "punk.gif" Then
             'add small gif
             pb.Location = New Point(2, 60)
-            pb.Image = New Bitmap("GIFs/punk.gif")
+            pb.Image = New Bitmap(AppDomain.CurrentDomain.BaseDirectory & "GIFs/punk.gif")
         Else
             sImage = "mc.gif"
             'add small gif
             pb.Location = New Point(30, 25)
-            pb.Image = New Bitmap("GIFs/mc.gif")
+            pb.Image = New Bitmap(AppDomain.CurrentDomain.BaseDirectory & "GIFs/mc.gif")
         End If
         Me.Controls.Add(pb)
 

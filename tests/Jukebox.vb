@@ -3,7 +3,7 @@ Imports System.Threading
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' Starts Form1 as the program does, from the exe's folder, with the splash clicked away and
+''' Starts Form1 as the program does, from the exe's folder or the one given, with the splash clicked away and
 ''' every message box answered (by the button named in Answer); Dispose closes the window.
 ''' </summary>
 Public Class Jukebox
@@ -18,8 +18,8 @@ Public Class Jukebox
     Public Shared ReadOnly Folder As String = AppDomain.CurrentDomain.BaseDirectory
     Private WithEvents Closer As New System.Windows.Forms.Timer
 
-    Public Sub New(Optional ByVal settings As String = Nothing)
-        Environment.CurrentDirectory = Folder
+    Public Sub New(Optional ByVal settings As String = Nothing, Optional ByVal from As String = Nothing)
+        Environment.CurrentDirectory = If(from, Folder)
         File.Delete(Path.Combine(Folder, "Settings.ini"))
         If settings IsNot Nothing Then File.WriteAllText(Path.Combine(Folder, "Settings.ini"), settings)
         AddHandler Application.ThreadException, AddressOf Failed

@@ -12,6 +12,9 @@ Public Class StartTests
             Assert.True(Len(app.SplashStatus) <= 20, app.SplashStatus)
             Assert.DoesNotContain("Please check warnings", app.Messages)
         End Using
+        Using app As New Jukebox(from:=Audio.NewFolder())   ' a shortcut that starts it elsewhere
+            Assert.EndsWith(" - Trial version", app.Form.Text)
+        End Using
     End Sub
 
 End Class
