@@ -767,15 +767,11 @@ Partial Public Class Form1
                 End If
             End If
 
-            ' Recomputes sNextPlay from the top-level group holding TopNode, moving through
-            ' sibling groups until GetNextNode returns a path. Groups above that one are not
-            ' visited.
-            tnNext = TreeView1.TopNode
+            ' Recomputes sNextPlay from the first top-level group, moving through sibling groups
+            ' until GetNextNode returns a path.
+            If TreeView1.Nodes.Count > 0 Then tnNext = TreeView1.Nodes(0)
 
             If Not tnNext Is Nothing Then
-                If Not (TreeView1.TopNode.Parent Is Nothing) Then
-                    tnNext = TreeView1.TopNode.Parent
-                End If
                 sNextPlay = GetNextNode(tnNext, False, False)
 
                 Do While Len(sNextPlay) = 0 And Not tnNext.NextNode Is Nothing
@@ -849,19 +845,16 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Totals checked nodes from the group holding TopNode onward. It is skipped while bChecking is
-    ''' set, but bNextQueued is cleared on every call.
+    ''' Totals checked nodes from the first group onward. It is skipped while bChecking is set, but
+    ''' bNextQueued is cleared on every call.
     ''' </summary>
     Private Sub UpdateCheckCounter()
         Dim tnNext As TreeNode
 
         If Not bChecking Then
-            tnNext = TreeView1.TopNode
+            If TreeView1.Nodes.Count > 0 Then tnNext = TreeView1.Nodes(0)
 
             If Not tnNext Is Nothing Then
-                If Not (TreeView1.TopNode.Parent Is Nothing) Then
-                    tnNext = TreeView1.TopNode.Parent
-                End If
                 ' CountCheckedNodes can remove nodes, so this walk may shrink the tree.
                 iChecked = CountCheckedNodes(tnNext)
                 Do While Not tnNext.NextNode Is Nothing

@@ -92,19 +92,11 @@ Partial Public Class Form1
 
 
         If Not bChecking Then
-            ' The search starts at the first visible node, not the first node in the tree. It
-            ' goes up at most one level, then moves forward through siblings. Anything
-            ' scrolled above that point is not reached.
-            thisNode = Me.TreeView1.TopNode
+            ' The search starts at the first root, wherever the tree is scrolled, then moves
+            ' forward through its siblings.
+            If Me.TreeView1.Nodes.Count > 0 Then thisNode = Me.TreeView1.Nodes(0)
 
             If Not (thisNode Is Nothing) Then
-
-                If Not Me.TreeView1.TopNode.Parent Is Nothing Then
-                    thisNode = Me.TreeView1.TopNode.Parent
-                    If ChangeColour Then
-                        thisNode.ForeColor = Color.FromName(NodeSelectedColour)
-                    End If
-                End If
 
                 ' With ChangeColour False, sNextPlay is left empty when nothing checked is
                 ' found. Callers test its length to decide whether to play.
@@ -117,7 +109,7 @@ Partial Public Class Form1
 
                 ' if we still don't have an answer and we have more 
                 ' nodes to look at then loop
-                Do While Len(sNextPlay) = 0 And Not (thisNode.NextNode Is Nothing)
+                Do While (ChangeColour Or Len(sNextPlay) = 0) And Not (thisNode.NextNode Is Nothing)
                     thisNode = thisNode.NextNode
                     If ChangeColour = False Then
                         sNextPlay = GetNextNode(thisNode, Uncheck, False)

@@ -321,13 +321,9 @@ Partial Public Class Form1
         UpdateCheckCounter()
         Dim tnParent As TreeNode
         TreeView1.BeginUpdate()
-        ' After CollapseAll the first visible node is normally a root. If it is a child, its
-        ' parent is taken, and the loop then follows NextNode through that node's siblings.
-        tnParent = TreeView1.TopNode
+        ' The loop follows NextNode from the first root through its siblings.
+        If TreeView1.Nodes.Count > 0 Then tnParent = TreeView1.Nodes(0)
         If Not tnParent Is Nothing Then
-            If Not TreeView1.TopNode.Parent Is Nothing Then
-                tnParent = TreeView1.TopNode.Parent
-            End If
             Do
                 ' Text is reset from Tag first, otherwise the count suffix from the last pass
                 ' would stay. The .m3u and .wpl checks below read this fresh Text.
@@ -484,11 +480,8 @@ Partial Public Class Form1
         TreeView1.Sorted = False
         ' This is toggled before the loop, so the walk applies the new setting.
         mnuFullFilePaths.Checked = Not mnuFullFilePaths.Checked
-        tnParent = TreeView1.TopNode
+        If TreeView1.Nodes.Count > 0 Then tnParent = TreeView1.Nodes(0)
         If Not tnParent Is Nothing Then
-            If Not TreeView1.TopNode.Parent Is Nothing Then
-                tnParent = TreeView1.TopNode.Parent
-            End If
             Do
                 If mnuFullFilePaths.Checked Then
                     tnParent.Text = tnParent.Tag

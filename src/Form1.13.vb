@@ -500,9 +500,9 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Searches only the level of the top node, or of its parent when the top node is a child. Each
-    ''' Tag is compared with f, ignoring case, and children are not searched. Returns True at the
-    ''' first match. With del, that node is removed, the counter updated and the next track chosen.
+    ''' Searches only the root level, from the first root. Each Tag is compared with f, ignoring
+    ''' case, and children are not searched. Returns True at the first match. With del, that node
+    ''' is removed, the counter updated and the next track chosen.
     ''' </summary>
     Private Function SearchTree(ByVal f As String, ByVal del As Boolean) As Boolean
 
@@ -511,10 +511,8 @@ Partial Public Class Form1
 
         Cursor.Current = Cursors.WaitCursor
         SearchTree = False
-        t = TreeView1.TopNode
+        If TreeView1.Nodes.Count > 0 Then t = TreeView1.Nodes(0)
         If Not t Is Nothing Then
-            'Searching the entire tree, start at the playlist node and get all tracks
-            If Not TreeView1.TopNode.Parent Is Nothing Then t = TreeView1.TopNode.Parent
             If LCase(t.Tag) = LCase(f) Then
                 SearchTree = True
                 If del Then

@@ -26,15 +26,13 @@ Partial Public Class Form1
             ' When the tree is empty, only this section header is written.
             PrintLine(2, "[" & sTitle & "]")
 
-            ' Collapsing first leaves only root-level nodes visible, so TopNode points at a root
-            ' or, at most, one level below it.
             TreeView1.CollapseAll()
 
-            Dim tmpNode As TreeNode = TreeView1.TopNode
+            ' The sibling walk below runs over the root-level entries from the first, wherever the
+            ' tree is scrolled.
+            Dim tmpNode As TreeNode = Nothing
+            If TreeView1.Nodes.Count > 0 Then tmpNode = TreeView1.Nodes(0)
             If tmpNode IsNot Nothing Then
-                ' This steps up one level so that the sibling walk below runs over root-level
-                ' entries.
-                If TreeView1.TopNode.Parent IsNot Nothing Then tmpNode = TreeView1.TopNode.Parent
                 PrintLine(2, "DEVICE=" & cfgDevice)
                 PrintLine(2, "DRIVER=" & cfgDriver)
                 PrintLine(2, "DIRECTX=" & cfgDirectX)

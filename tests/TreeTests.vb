@@ -141,6 +141,14 @@ Public Class TreeTests
             Assert.True(app.Form.mnuPunk.Checked)
             Assert.Equal("punk.gif", app.SplashImage)
             Assert.Equal(7D, app.Form.FaderValueBar.Value)
+            For i As Integer = 1 To 40                  ' more roots than the tree shows
+                Dim more As String = Audio.NewFolder()
+                File.WriteAllText(Path.Combine(more, "a.mp3"), "")
+                app.Form.AddFolder(more, False)
+            Next
+            app.Form.TreeView1.TopNode = app.Form.TreeView1.Nodes(41)
+            app.Form.mnuFileSave.PerformClick()
+            Assert.Contains("FOLDER=" & dir, File.ReadAllText(Path.Combine(Jukebox.Folder, "Settings.ini")))
         End Using
     End Sub
 
