@@ -227,7 +227,7 @@ Partial Public Class Form1
                 ' Only lines that mention .mp3, .wma or .ogg somewhere, in any case, are
                 ' considered. All other lines are skipped without being counted.
                 If Len(sLine) > 0 And (InStr(LCase(sLine), ".mp3") > 0 Or InStr(LCase(sLine), ".wma") > 0 Or InStr(LCase(sLine), ".ogg") > 0) Then
-                    If Len(Dir(sLine)) > 0 Then
+                    If File.Exists(sLine) Then
                         iCount += 1
                         If iCount = 1 Then TreeView1.Nodes.Add(oNode) ' add when contains mp3 entries
                         If mnuFullFilePaths.Checked Then
@@ -251,7 +251,7 @@ Partial Public Class Form1
                         sPath = Strings.Left(m3u, InStr(m3u, Helper.getFileName(m3u)) - 1)
                         sPath &= sLine
                         ' relative path ?
-                        If Len(Dir(sPath)) > 0 Then
+                        If File.Exists(sPath) Then
                             iCount += 1
                             If iCount = 1 Then TreeView1.Nodes.Add(oNode) ' add when contains mp3 entries
                             If mnuFullFilePaths.Checked Then
@@ -386,9 +386,13 @@ Partial Public Class Form1
                         ' Cuts the path off before the tid attribute. For <media src="C:\a.mp3"
                         ' tid="{x}"/>, the Mid above leaves C:\a.mp3" tid=..., where tid= starts
                         ' at 11. Taking 11 - 3 = 8 characters drops the closing quote and the
-                        ' space, leaving C:\a.mp3. A media line without tid= gives a negative
-                        ' length, which Strings.Left rejects with an exception.
-                        sLine = Strings.Left(sLine, InStr(LCase(sLine), "tid=") - 3)
+                        ' space, leaving C:\a.mp3. A media line without tid= is cut at its
+                        ' closing quote.
+                        If InStr(LCase(sLine), "tid=") > 0 Then
+                            sLine = Strings.Left(sLine, InStr(LCase(sLine), "tid=") - 3)
+                        Else
+                            sLine = Strings.Left(sLine, InStr(sLine & Chr(34), Chr(34)) - 1)
+                        End If
 
                         ' Removes any quote the fixed offsets above left behind.
                         If Strings.Left(sLine, 1) = Chr(34) Then
@@ -398,7 +402,7 @@ Partial Public Class Form1
                             sLine = Strings.Left(sLine, Len(sLine) - 1)
                         End If
 
-                        If Len(Dir(sLine)) > 0 Then
+                        If File.Exists(sLine) Then
                             iCount += 1
                             If iCount = 1 Then TreeView1.Nodes.Add(oNode) ' add when contains mp3 entries
                             If mnuFullFilePaths.Checked Then
@@ -420,7 +424,7 @@ Partial Public Class Form1
                             sPath = Strings.Left(wpl, InStr(wpl, Helper.getFileName(wpl)) - 1)
                             sPath &= sLine
                             ' relative path ?
-                            If Len(Dir(sPath)) > 0 Then
+                            If File.Exists(sPath) Then
                                 iCount += 1
                                 If iCount = 1 Then TreeView1.Nodes.Add(oNode) ' add when contains mp3 entries
                                 If mnuFullFilePaths.Checked Then

@@ -16,7 +16,7 @@ Public Class TreeTests
         File.WriteAllLines(m3u, {"#EXTM3U", a, "songs/b.mp3", "songs/gone.mp3"})
         Audio.Tone(Path.Combine(dir, "songs", "b.mp3"), 1)
         Dim wpl As String = Path.Combine(dir, "party.wpl")
-        File.WriteAllLines(wpl, {"<smil><body><seq>", "<media src=""songs/a.mp3"" tid=""{1}""/>", "</seq></body></smil>"})
+        File.WriteAllLines(wpl, {"<smil><body><seq>", "<media src=""songs/a.mp3"" tid=""{1}""/>", "<media src=""songs/b.mp3""/>", "</seq></body></smil>"})
         Dim empty As String = Path.Combine(dir, "empty.m3u")
         File.WriteAllLines(empty, {"#EXTM3U", "nothing.txt"})
         Using app As New Jukebox()
@@ -24,10 +24,10 @@ Public Class TreeTests
             app.Form.mnuFilePlaylistAdd.PerformClick()
             app.DialogFile = wpl
             app.Form.mnuFilePlaylistAdd.PerformClick()
-            Assert.Equal({"mix  [2 entries in m3u playlist]", "party  [1 entries in playlist]"}, Texts(app.Form.TreeView1.Nodes))
+            Assert.Equal({"mix  [2 entries in m3u playlist]", "party  [2 entries in playlist]"}, Texts(app.Form.TreeView1.Nodes))
             Assert.Equal({"a.mp3", "b.mp3"}, Texts(app.Form.TreeView1.Nodes(0).Nodes))
             Assert.True(app.Form.TreeView1.Nodes(0).Nodes.Cast(Of TreeNode).All(Function(n) n.Checked))
-            Assert.Equal("  [  5 tracks selected  ]", app.Form.MusicSelector.Text)
+            Assert.Equal("  [  6 tracks selected  ]", app.Form.MusicSelector.Text)
 
             app.DialogFile = m3u
             app.Form.mnuFilePlaylistAdd.PerformClick()
@@ -40,7 +40,7 @@ Public Class TreeTests
             app.Answer = "Yes"
             app.Form.TreeView1.SelectedNode = app.Form.TreeView1.Nodes(0)
             Jukebox.Raise(app.Form.TreeView1, "OnKeyUp", New KeyEventArgs(Keys.Delete))
-            Assert.Equal({"party.wpl  [1 entries in playlist]"}, Texts(app.Form.TreeView1.Nodes))
+            Assert.Equal({"party.wpl  [2 entries in playlist]"}, Texts(app.Form.TreeView1.Nodes))
             app.DialogFile = m3u
             app.Form.mnuFilePlaylistAdd.PerformClick()
             Dim mix As TreeNode = app.Form.TreeView1.Nodes.Cast(Of TreeNode).First(Function(n) n.Text.StartsWith("mix"))
