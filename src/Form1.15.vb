@@ -150,8 +150,8 @@ Partial Public Class Form1
             sFolder = Mid(sFolder, InStr(sFolder, "<key>Location</key><string>") + Len("<key>Location</key><string>"))
             sFolder = Strings.Left(sFolder, InStr(sFolder, "<") - 1)
 
-            ' replace %20 with ' '
-            sFolder = Replace(sFolder, "%20", " ")
+            ' decode the XML entities (&#38; is '&') and the %-escapes of the URL (%20 is ' ')
+            sFolder = Uri.UnescapeDataString(System.Net.WebUtility.HtmlDecode(sFolder))
 
             ' remove redundent bit
             sFolder = Replace(sFolder, "file://localhost", "")

@@ -97,7 +97,7 @@ Public Class TreeTests
         End Using
         Directory.CreateDirectory(Path.GetDirectoryName(xml))
         File.WriteAllLines(xml, {"<plist><dict>", "<key>Tracks</key>", "<dict>",
-            "<key>1</key><dict>", "<key>Track ID</key><integer>1</integer>", "<key>Location</key><string>file://localhost/C:/Music/One%20Song.mp3</string>", "</dict>",
+            "<key>1</key><dict>", "<key>Track ID</key><integer>1</integer>", "<key>Location</key><string>file://localhost/C:/Music/One%20Caf%C3%A9%20&#38;%20Song.mp3</string>", "</dict>",
             "<key>2</key><dict>", "<key>Track ID</key><integer>2</integer>", "<key>Location</key><string>file://localhost/C:/Music/Two.mp3</string>", "</dict>",
             "</dict>", "<key>Playlists</key>", "<array>",
             "<dict>", "<key>Name</key><string>Library</string>", "<key>Playlist Items</key>", "<array>", "<dict>", "<key>Track ID</key><integer>1</integer>", "</dict>", "</array>", "</dict>",
@@ -108,7 +108,7 @@ Public Class TreeTests
             Using app As New Jukebox()
                 app.Form.mnuImportiTunes.PerformClick()
                 Assert.Equal({"Party (iTunes Import)  [2 entries in playlist]"}, Texts(app.Form.TreeView1.Nodes))
-                Assert.Equal({"One Song.mp3", "Two.mp3"}, Texts(app.Form.TreeView1.Nodes(0).Nodes))
+                Assert.Equal({"One Café & Song.mp3", "Two.mp3"}, Texts(app.Form.TreeView1.Nodes(0).Nodes))
             End Using
         Finally
             Directory.Delete(Path.GetDirectoryName(xml), True)
