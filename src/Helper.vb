@@ -41,10 +41,12 @@ Module Helper
                 r = Left(r, Len(r) - 1)
                 cd.Color = Color.FromName(r)
             Else
-                cd.Color = Color.FromName(c)
+                ' A colour without a name comes as "#RRGGBB", as the dialog's result gives it.
+                cd.Color = If(Left$(c, 1) = "#", ColorTranslator.FromHtml(c), Color.FromName(c))
             End If
         End If
         If cd.ShowDialog = DialogResult.OK Then
+            If Not cd.Color.IsNamedColor Then Return ColorTranslator.ToHtml(cd.Color)
             r = cd.Color.ToString
             If LCase$(Left$(r, 7)) = "color [" Then
                 r = Mid$(r, 8)

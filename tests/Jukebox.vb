@@ -47,7 +47,8 @@ Public Class Jukebox
                 SplashImage = splash.sImage
                 splash.bCloseSplash = True
             ElseIf f.GetType().Name = "DialogForm" AndAlso f.Visible Then
-                ' A file dialog: the file's name is typed in and Open (or Save) pressed.
+                ' A file dialog: the file's name is typed in and Open pressed; a colour dialog: the
+                ' palette's top left colour is clicked and OK pressed.
                 Dim all As New List(Of Control)
                 Dim walk As Action(Of Control) = Sub(c)
                                                      all.Add(c)
@@ -56,8 +57,9 @@ Public Class Jukebox
                                                      Next
                                                  End Sub
                 walk(f)
-                all.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = DialogFile
-                all.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
+                Dim name As ComboBox = all.OfType(Of ComboBox)().FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                If name IsNot Nothing Then name.Text = DialogFile Else Raise(all.First(Function(c) c.GetType().Name = "SmallColorControl" AndAlso c.Location = New Point(0, 15)), "OnClick")
+                all.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = If(name Is Nothing, "OK", "Open")).PerformClick()
             ElseIf f.GetType().Name = "MessageBoxForm" Then
                 Dim text As String = CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f))
                 Messages.Add(text)

@@ -194,4 +194,11 @@ Public Class TreeTests
         Assert.Contains("Playing on Deck1 - " & Path.Combine(dir, "a.ogg"), File.ReadAllText(Path.Combine(Jukebox.Folder, "Log.txt")))
     End Sub
 
+    <Fact>
+    Public Sub APaletteColourWithoutANameComesBackFromTheColourDialogAsItsHexCode()
+        Using app As New Jukebox()
+            Assert.Equal("#FF8080", Helper.GetColour(""))
+        End Using
+    End Sub
+
 End Class
