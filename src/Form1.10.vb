@@ -40,12 +40,14 @@ Partial Public Class Form1
                 End If
 
                 If mnuWMA.Checked Then
+                    Bass.BASS_ChannelStop(hRecord)
                     Bass.BASS_WMA_EncodeClose(wmaRecord)
                     bRecording = False
                     MsgBox("Recording to WMA has stopped", vbOKOnly + vbExclamation, sTitle)
                 End If
 
                 If mnuWAV.Checked Then
+                    Bass.BASS_ChannelStop(hRecord)
                     wavRecord.Close()
                     bRecording = False
                     MsgBox("Recording to WAV has stopped", vbOKOnly + vbExclamation, sTitle)

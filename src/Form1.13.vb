@@ -22,8 +22,7 @@ Partial Public Class Form1
         Dim tv As New TreeNode(WMP_ADJUST, 0, 0)
         tv.ForeColor = System.Drawing.Color.FromName(NodeUnselectedColour)
         tv.Tag = WMP_ADJUST
-        ' k is Int16, so this loop holds only for collections of up to 32767 items.
-        For k As Int16 = 0 To (pc.count - 1)
+        For k As Integer = 0 To (pc.count - 1)
             ' Get the file at index k.
             i = pc.Item(k)
             ' Only items that either attribute atom marks as a playlist are taken; everything else

@@ -136,27 +136,27 @@ Module Helper
         '======== Check BPM =========
         bpm60 = Bass.BASS_FX_BPM_DecodeGet(iChan, 15, 18, 0, 0, IntPtr.Zero)
 
-        If bpm60 > 1 Then count += 1S
+        If bpm60 > 1 Then count += 1S Else bpm60 = 0
         If bpm60 > highbpm Then highbpm = bpm60
         If bpm60 < lowbpm And bpm60 > 1 Then lowbpm = bpm60
 
         bpm70 = Bass.BASS_FX_BPM_DecodeGet(iChan, 30, 33, 0, 0, IntPtr.Zero)
-        If bpm70 > 1 Then count += 1S
+        If bpm70 > 1 Then count += 1S Else bpm70 = 0
         If bpm70 > highbpm Then highbpm = bpm70
         If bpm70 < lowbpm And bpm70 > 1 Then lowbpm = bpm70
 
         bpm90 = Bass.BASS_FX_BPM_DecodeGet(iChan, 45, 48, 0, 0, IntPtr.Zero)
-        If bpm90 > 1 Then count += 1S
+        If bpm90 > 1 Then count += 1S Else bpm90 = 0
         If bpm90 > highbpm Then highbpm = bpm90
         If bpm90 < lowbpm And bpm90 > 1 Then lowbpm = bpm90
 
         bpm120 = Bass.BASS_FX_BPM_DecodeGet(iChan, 60, 63, 0, 0, IntPtr.Zero)
-        If bpm120 > 1 Then count += 1S
+        If bpm120 > 1 Then count += 1S Else bpm120 = 0
         If bpm120 > highbpm Then highbpm = bpm120
         If bpm120 < lowbpm And bpm120 > 1 Then lowbpm = bpm120
 
         bpm160 = Bass.BASS_FX_BPM_DecodeGet(iChan, 75, 78, 0, 0, IntPtr.Zero)
-        If bpm160 > 1 Then count += 1S
+        If bpm160 > 1 Then count += 1S Else bpm160 = 0
         If bpm160 > highbpm Then highbpm = bpm160
         If bpm160 < lowbpm And bpm160 > 1 Then lowbpm = bpm160
 

@@ -80,9 +80,9 @@ Public Class WMFSDKCalls
                 attributeValue = GetAttributeByName(headerInfo, "WM/Year", pType)
                 If (pType = WMFSDKWrapper.WMT_ATTR_DATATYPE.WMT_TYPE_STRING) Then
                     t = ConvertToString(attributeValue)
-                    ' An empty year is skipped because Year is an Integer. Option Strict Off lets
-                    ' the string convert implicitly.
-                    If Len(t) > 0 Then mfi.Year = ConvertToString(attributeValue)
+                    ' An empty year is skipped because Year is an Integer. Val reads the leading
+                    ' number, so a full date such as "1973-03-01" gives 1973.
+                    If Len(t) > 0 Then mfi.Year = Val(t)
                 End If
 
                 'Get Composer
