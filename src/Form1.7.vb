@@ -410,6 +410,7 @@ Partial Public Class Form1
                 If sINI = "SOUND=07" Then mnuSound07.Checked = True
                 If sINI = "SOUND=08" Then mnuSound08.Checked = True
                 If sINI = "SOUND=09" Then mnuSound09.Checked = True
+                If sINI = "SOUND=10" Then mnuSound10.Checked = True
                 If sINI = "SOUND=11" Then mnuSound11.Checked = True
                 If sINI = "SOUND=12" Then mnuSound12.Checked = True
                 If sINI = "SOUND=13" Then mnuSound13.Checked = True

@@ -121,7 +121,7 @@ Partial Public Class Form1
 
             FileClose(2)
         Catch ex As Exception
-
+            FileClose(2)
         End Try
 
     End Sub

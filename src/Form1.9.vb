@@ -49,7 +49,7 @@ Partial Public Class Form1
                 sVolumeName = ":\"
             End If
             ' Built exactly as in the loop below, so that it matches the Tag of this drive's node.
-            sTitle = Marshal.PtrToStringAnsi(Bass.BASS_CD_GetDriveDescription(iCurrent))
+            sTitle = Trim$(Marshal.PtrToStringAnsi(Bass.BASS_CD_GetDriveDescription(iCurrent)))
             sTitle = AUDIOCD_ADJUST & Space(1) & sVolumeName & " is a " & sTitle
             SearchTree(sTitle, True)
         End If

@@ -155,9 +155,9 @@ Public Class WMFSDKCalls
         Else
             If value.Length >= 2 Then
                 If CByte(value.GetValue(0)) = &HFE AndAlso CByte(value.GetValue(1)) = &HFF Then
-                    Return New String(System.Text.Encoding.Unicode.GetChars(value))
+                    Return New String(System.Text.Encoding.BigEndianUnicode.GetChars(value, 2, value.Length - 2))
                 ElseIf CByte(value.GetValue(0)) = &HFF AndAlso CByte(value.GetValue(1)) = &HFE Then
-                    Return New String(System.Text.Encoding.BigEndianUnicode.GetChars(value))
+                    Return New String(System.Text.Encoding.Unicode.GetChars(value, 2, value.Length - 2))
                 Else
                     Dim charIndex As Integer
                     Dim unicodeValue As New System.Text.StringBuilder(value.Length \ 2)
