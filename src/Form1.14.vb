@@ -250,6 +250,7 @@ Partial Public Class Form1
             Next file
             Debug.WriteLine("Artwork files=" & CStr(sArtwork.Length))
             If UBound(sArtwork) > 0 Then
+                If pArtwork.Image IsNot Nothing Then pArtwork.Image.Dispose()
                 pArtwork.Image = Image.FromFile(sArtwork(1))
                 pArtwork.Visible = True
             End If
@@ -259,6 +260,7 @@ Partial Public Class Form1
             If UBound(sArtwork) > 0 Then
                 iArtwork += 1
                 If iArtwork = (UBound(sArtwork)) Then iArtwork = 0
+                If pArtwork.Image IsNot Nothing Then pArtwork.Image.Dispose()
                 pArtwork.Image = Image.FromFile(sArtwork(iArtwork + 1))
                 pArtwork.Visible = True
             End If

@@ -18,6 +18,7 @@ Partial Public Class Form1
         sImage = "mc.gif"
         pb.Size = New Size(200, 200)
         pb.Location = New Point(645, 25)
+        pb.Image.Dispose()
         pb.Image = New Bitmap(AppDomain.CurrentDomain.BaseDirectory & "GIFs/mc_small.gif")
     End Sub
 
@@ -28,6 +29,7 @@ Partial Public Class Form1
         sImage = "punk.gif"
         pb.Size = New Size(200, 190)
         pb.Location = New Point(650, 40)
+        pb.Image.Dispose()
         pb.Image = New Bitmap(AppDomain.CurrentDomain.BaseDirectory & "GIFs/punk_small.gif")
     End Sub
 
