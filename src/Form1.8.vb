@@ -119,8 +119,9 @@ Partial Public Class Form1
                 Loop
             End If
 
-            FileClose(2)
         Catch ex As Exception
+
+        Finally
             FileClose(2)
         End Try
 
