@@ -193,7 +193,7 @@ Partial Public Class Form1
         Me.GroupBox1.Size = New System.Drawing.Size(256, 368)
         Me.GroupBox1.TabIndex = 2
         Me.GroupBox1.TabStop = False
-        Me.GroupBox1.Text = DECK1_ADJUST
+        Me.GroupBox1.Text = "[  Virtual Deck 1  ]"
         Me.ToolTip.SetToolTip(Me.GroupBox1, "Virtual Deck 1")
         '
         'btnRewind1
@@ -214,7 +214,7 @@ Partial Public Class Form1
         Me.btnRemix13.ForeColor = System.Drawing.Color.Black
         Me.btnRemix13.Location = New System.Drawing.Point(120, 344)
         Me.btnRemix13.Name = "btnRemix13"
-        Me.btnRemix13.Size = New System.Drawing.Size(56, FAINT_ADJUST)
+        Me.btnRemix13.Size = New System.Drawing.Size(56, 20)
         Me.btnRemix13.TabIndex = 32
         Me.btnRemix13.Text = "Shouts 3"
         Me.ToolTip.SetToolTip(Me.btnRemix13, "Add SHOUT effect")
@@ -227,7 +227,7 @@ Partial Public Class Form1
         Me.btnRemix12.ForeColor = System.Drawing.Color.Black
         Me.btnRemix12.Location = New System.Drawing.Point(64, 344)
         Me.btnRemix12.Name = "btnRemix12"
-        Me.btnRemix12.Size = New System.Drawing.Size(56, FAINT_ADJUST)
+        Me.btnRemix12.Size = New System.Drawing.Size(56, 20)
         Me.btnRemix12.TabIndex = 31
         Me.btnRemix12.Text = "Shouts 2"
         Me.ToolTip.SetToolTip(Me.btnRemix12, "Add SHOUT effect")
@@ -236,9 +236,9 @@ Partial Public Class Form1
         '
         Me.BPM1.BackColor = System.Drawing.Color.Transparent
         Me.BPM1.Font = New System.Drawing.Font("Verdana", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.BPM1.Location = New System.Drawing.Point(SCALE_ADJUST, 275)
+        Me.BPM1.Location = New System.Drawing.Point(80, 275)
         Me.BPM1.Name = "BPM1"
-        Me.BPM1.Size = New System.Drawing.Size(SCALE_ADJUST, 16)
+        Me.BPM1.Size = New System.Drawing.Size(80, 16)
         Me.BPM1.TabIndex = 11
         Me.BPM1.Text = "BPM"
         Me.BPM1.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
@@ -302,7 +302,7 @@ Partial Public Class Form1
         Me.btnChorus1.ForeColor = System.Drawing.Color.Black
         Me.btnChorus1.Location = New System.Drawing.Point(8, 296)
         Me.btnChorus1.Name = "btnChorus1"
-        Me.btnChorus1.Size = New System.Drawing.Size(56, FAINT_ADJUST)
+        Me.btnChorus1.Size = New System.Drawing.Size(56, 20)
         Me.btnChorus1.TabIndex = 21
         Me.btnChorus1.TabStop = False
         Me.btnChorus1.Text = "Chorus"
@@ -316,7 +316,7 @@ Partial Public Class Form1
         Me.btnEcho12.ForeColor = System.Drawing.Color.Black
         Me.btnEcho12.Location = New System.Drawing.Point(64, 320)
         Me.btnEcho12.Name = "btnEcho12"
-        Me.btnEcho12.Size = New System.Drawing.Size(56, FAINT_ADJUST)
+        Me.btnEcho12.Size = New System.Drawing.Size(56, 20)
         Me.btnEcho12.TabIndex = 24
         Me.btnEcho12.TabStop = False
         Me.btnEcho12.Text = "Echo 2"
@@ -330,8 +330,8 @@ Partial Public Class Form1
         Me.btnEcho13.ForeColor = System.Drawing.Color.Black
         Me.btnEcho13.Location = New System.Drawing.Point(120, 320)
         Me.btnEcho13.Name = "btnEcho13"
-        Me.btnEcho13.Size = New System.Drawing.Size(56, FAINT_ADJUST)
-        Me.btnEcho13.TabIndex = BANDS
+        Me.btnEcho13.Size = New System.Drawing.Size(56, 20)
+        Me.btnEcho13.TabIndex = 25
         Me.btnEcho13.TabStop = False
         Me.btnEcho13.Text = "Echo 3"
         Me.ToolTip.SetToolTip(Me.btnEcho13, "Add ECHO effect")
@@ -344,8 +344,8 @@ Partial Public Class Form1
         Me.btnFlanger1.ForeColor = System.Drawing.Color.Black
         Me.btnFlanger1.Location = New System.Drawing.Point(64, 296)
         Me.btnFlanger1.Name = "btnFlanger1"
-        Me.btnFlanger1.Size = New System.Drawing.Size(56, FAINT_ADJUST)
-        Me.btnFlanger1.TabIndex = FAINT_ADJUST
+        Me.btnFlanger1.Size = New System.Drawing.Size(56, 20)
+        Me.btnFlanger1.TabIndex = 20
         Me.btnFlanger1.TabStop = False
         Me.btnFlanger1.Text = "Flanger"
         Me.ToolTip.SetToolTip(Me.btnFlanger1, "Add FLANGER effect")
@@ -358,7 +358,7 @@ Partial Public Class Form1
         Me.btnWah1.ForeColor = System.Drawing.Color.Black
         Me.btnWah1.Location = New System.Drawing.Point(176, 320)
         Me.btnWah1.Name = "btnWah1"
-        Me.btnWah1.Size = New System.Drawing.Size(56, FAINT_ADJUST)
+        Me.btnWah1.Size = New System.Drawing.Size(56, 20)
         Me.btnWah1.TabIndex = 23
         Me.btnWah1.TabStop = False
         Me.btnWah1.Text = "Wah"
@@ -372,7 +372,7 @@ Partial Public Class Form1
         Me.btnRemix11.ForeColor = System.Drawing.Color.Black
         Me.btnRemix11.Location = New System.Drawing.Point(8, 344)
         Me.btnRemix11.Name = "btnRemix11"
-        Me.btnRemix11.Size = New System.Drawing.Size(56, FAINT_ADJUST)
+        Me.btnRemix11.Size = New System.Drawing.Size(56, 20)
         Me.btnRemix11.TabIndex = 26
         Me.btnRemix11.Text = "Shouts 1"
         Me.ToolTip.SetToolTip(Me.btnRemix11, "Add SHOUT effect")
@@ -385,7 +385,7 @@ Partial Public Class Form1
         Me.btnPhaser1.ForeColor = System.Drawing.Color.Black
         Me.btnPhaser1.Location = New System.Drawing.Point(120, 296)
         Me.btnPhaser1.Name = "btnPhaser1"
-        Me.btnPhaser1.Size = New System.Drawing.Size(56, FAINT_ADJUST)
+        Me.btnPhaser1.Size = New System.Drawing.Size(56, 20)
         Me.btnPhaser1.TabIndex = 22
         Me.btnPhaser1.TabStop = False
         Me.btnPhaser1.Text = "Phaser"
@@ -399,7 +399,7 @@ Partial Public Class Form1
         Me.btnReverb1.ForeColor = System.Drawing.Color.Black
         Me.btnReverb1.Location = New System.Drawing.Point(176, 296)
         Me.btnReverb1.Name = "btnReverb1"
-        Me.btnReverb1.Size = New System.Drawing.Size(56, FAINT_ADJUST)
+        Me.btnReverb1.Size = New System.Drawing.Size(56, 20)
         Me.btnReverb1.TabIndex = 16
         Me.btnReverb1.TabStop = False
         Me.btnReverb1.Text = "Reverb"
@@ -413,7 +413,7 @@ Partial Public Class Form1
         Me.btnEcho11.ForeColor = System.Drawing.Color.Black
         Me.btnEcho11.Location = New System.Drawing.Point(8, 320)
         Me.btnEcho11.Name = "btnEcho11"
-        Me.btnEcho11.Size = New System.Drawing.Size(56, FAINT_ADJUST)
+        Me.btnEcho11.Size = New System.Drawing.Size(56, 20)
         Me.btnEcho11.TabIndex = 18
         Me.btnEcho11.TabStop = False
         Me.btnEcho11.Text = "Echo 1"
@@ -426,7 +426,7 @@ Partial Public Class Form1
         Me.TrackBar1.Cursor = System.Windows.Forms.Cursors.Hand
         Me.TrackBar1.LargeChange = 0
         Me.TrackBar1.Location = New System.Drawing.Point(32, 224)
-        Me.TrackBar1.Maximum = EFFECT_PRIORITY
+        Me.TrackBar1.Maximum = 100
         Me.TrackBar1.Name = "TrackBar1"
         Me.TrackBar1.Size = New System.Drawing.Size(192, 45)
         Me.TrackBar1.SmallChange = 0
@@ -444,7 +444,7 @@ Partial Public Class Form1
         Me.Mp3Tag1.Location = New System.Drawing.Point(8, 24)
         Me.Mp3Tag1.Name = "Mp3Tag1"
         Me.Mp3Tag1.Size = New System.Drawing.Size(240, 120)
-        Me.Mp3Tag1.TabIndex = FADEIN_ADJUST
+        Me.Mp3Tag1.TabIndex = 30
         Me.Mp3Tag1.Text = "Mp3Tag1"
         Me.Mp3Tag1.TextAlign = System.Drawing.ContentAlignment.TopCenter
         '
@@ -482,7 +482,7 @@ Partial Public Class Form1
         Me.GroupBox2.Size = New System.Drawing.Size(256, 368)
         Me.GroupBox2.TabIndex = 3
         Me.GroupBox2.TabStop = False
-        Me.GroupBox2.Text = DECK2_ADJUST
+        Me.GroupBox2.Text = "[  Virtual Deck 2  ]"
         Me.ToolTip.SetToolTip(Me.GroupBox2, "Virtual Deck 2")
         '
         'btnRemix23
@@ -492,7 +492,7 @@ Partial Public Class Form1
         Me.btnRemix23.ForeColor = System.Drawing.Color.Black
         Me.btnRemix23.Location = New System.Drawing.Point(120, 344)
         Me.btnRemix23.Name = "btnRemix23"
-        Me.btnRemix23.Size = New System.Drawing.Size(56, FAINT_ADJUST)
+        Me.btnRemix23.Size = New System.Drawing.Size(56, 20)
         Me.btnRemix23.TabIndex = 33
         Me.btnRemix23.Text = "Shouts 3"
         Me.ToolTip.SetToolTip(Me.btnRemix23, "Add SHOUT effect")
@@ -504,7 +504,7 @@ Partial Public Class Form1
         Me.btnRemix22.ForeColor = System.Drawing.Color.Black
         Me.btnRemix22.Location = New System.Drawing.Point(64, 344)
         Me.btnRemix22.Name = "btnRemix22"
-        Me.btnRemix22.Size = New System.Drawing.Size(56, FAINT_ADJUST)
+        Me.btnRemix22.Size = New System.Drawing.Size(56, 20)
         Me.btnRemix22.TabIndex = 32
         Me.btnRemix22.Text = "Shouts 2"
         Me.ToolTip.SetToolTip(Me.btnRemix22, "Add SHOUT effect")
@@ -578,7 +578,7 @@ Partial Public Class Form1
         Me.btnRemix21.ForeColor = System.Drawing.Color.Black
         Me.btnRemix21.Location = New System.Drawing.Point(8, 344)
         Me.btnRemix21.Name = "btnRemix21"
-        Me.btnRemix21.Size = New System.Drawing.Size(56, FAINT_ADJUST)
+        Me.btnRemix21.Size = New System.Drawing.Size(56, 20)
         Me.btnRemix21.TabIndex = 27
         Me.btnRemix21.Text = "Shouts 1"
         Me.ToolTip.SetToolTip(Me.btnRemix21, "Add SHOUT effect")
@@ -590,7 +590,7 @@ Partial Public Class Form1
         Me.btnReverb2.ForeColor = System.Drawing.Color.Black
         Me.btnReverb2.Location = New System.Drawing.Point(176, 296)
         Me.btnReverb2.Name = "btnReverb2"
-        Me.btnReverb2.Size = New System.Drawing.Size(56, FAINT_ADJUST)
+        Me.btnReverb2.Size = New System.Drawing.Size(56, 20)
         Me.btnReverb2.TabIndex = 17
         Me.btnReverb2.TabStop = False
         Me.btnReverb2.Text = "Reverb"
@@ -603,7 +603,7 @@ Partial Public Class Form1
         Me.btnEcho21.ForeColor = System.Drawing.Color.Black
         Me.btnEcho21.Location = New System.Drawing.Point(8, 320)
         Me.btnEcho21.Name = "btnEcho21"
-        Me.btnEcho21.Size = New System.Drawing.Size(56, FAINT_ADJUST)
+        Me.btnEcho21.Size = New System.Drawing.Size(56, 20)
         Me.btnEcho21.TabIndex = 19
         Me.btnEcho21.TabStop = False
         Me.btnEcho21.Text = "Echo 1"
@@ -616,7 +616,7 @@ Partial Public Class Form1
         Me.btnFlanger2.ForeColor = System.Drawing.Color.Black
         Me.btnFlanger2.Location = New System.Drawing.Point(64, 296)
         Me.btnFlanger2.Name = "btnFlanger2"
-        Me.btnFlanger2.Size = New System.Drawing.Size(56, FAINT_ADJUST)
+        Me.btnFlanger2.Size = New System.Drawing.Size(56, 20)
         Me.btnFlanger2.TabIndex = 21
         Me.btnFlanger2.TabStop = False
         Me.btnFlanger2.Text = "Flanger"
@@ -629,8 +629,8 @@ Partial Public Class Form1
         Me.btnEcho22.ForeColor = System.Drawing.Color.Black
         Me.btnEcho22.Location = New System.Drawing.Point(64, 320)
         Me.btnEcho22.Name = "btnEcho22"
-        Me.btnEcho22.Size = New System.Drawing.Size(56, FAINT_ADJUST)
-        Me.btnEcho22.TabIndex = BANDS
+        Me.btnEcho22.Size = New System.Drawing.Size(56, 20)
+        Me.btnEcho22.TabIndex = 25
         Me.btnEcho22.TabStop = False
         Me.btnEcho22.Text = "Echo 2"
         Me.ToolTip.SetToolTip(Me.btnEcho22, "Add ECHO effect")
@@ -642,7 +642,7 @@ Partial Public Class Form1
         Me.btnChorus2.ForeColor = System.Drawing.Color.Black
         Me.btnChorus2.Location = New System.Drawing.Point(8, 296)
         Me.btnChorus2.Name = "btnChorus2"
-        Me.btnChorus2.Size = New System.Drawing.Size(56, FAINT_ADJUST)
+        Me.btnChorus2.Size = New System.Drawing.Size(56, 20)
         Me.btnChorus2.TabIndex = 22
         Me.btnChorus2.TabStop = False
         Me.btnChorus2.Text = "Chorus"
@@ -655,7 +655,7 @@ Partial Public Class Form1
         Me.btnPhaser2.ForeColor = System.Drawing.Color.Black
         Me.btnPhaser2.Location = New System.Drawing.Point(120, 296)
         Me.btnPhaser2.Name = "btnPhaser2"
-        Me.btnPhaser2.Size = New System.Drawing.Size(56, FAINT_ADJUST)
+        Me.btnPhaser2.Size = New System.Drawing.Size(56, 20)
         Me.btnPhaser2.TabIndex = 23
         Me.btnPhaser2.TabStop = False
         Me.btnPhaser2.Text = "Phaser"
@@ -668,7 +668,7 @@ Partial Public Class Form1
         Me.btnWah2.ForeColor = System.Drawing.Color.Black
         Me.btnWah2.Location = New System.Drawing.Point(176, 320)
         Me.btnWah2.Name = "btnWah2"
-        Me.btnWah2.Size = New System.Drawing.Size(56, FAINT_ADJUST)
+        Me.btnWah2.Size = New System.Drawing.Size(56, 20)
         Me.btnWah2.TabIndex = 24
         Me.btnWah2.TabStop = False
         Me.btnWah2.Text = "Wah"
@@ -681,7 +681,7 @@ Partial Public Class Form1
         Me.btnEcho23.ForeColor = System.Drawing.Color.Black
         Me.btnEcho23.Location = New System.Drawing.Point(120, 320)
         Me.btnEcho23.Name = "btnEcho23"
-        Me.btnEcho23.Size = New System.Drawing.Size(56, FAINT_ADJUST)
+        Me.btnEcho23.Size = New System.Drawing.Size(56, 20)
         Me.btnEcho23.TabIndex = 26
         Me.btnEcho23.TabStop = False
         Me.btnEcho23.Text = "Echo 3"
@@ -694,7 +694,7 @@ Partial Public Class Form1
         Me.TrackBar2.Cursor = System.Windows.Forms.Cursors.Hand
         Me.TrackBar2.LargeChange = 0
         Me.TrackBar2.Location = New System.Drawing.Point(32, 224)
-        Me.TrackBar2.Maximum = EFFECT_PRIORITY
+        Me.TrackBar2.Maximum = 100
         Me.TrackBar2.Name = "TrackBar2"
         Me.TrackBar2.Size = New System.Drawing.Size(192, 45)
         Me.TrackBar2.SmallChange = 0
@@ -755,7 +755,7 @@ Partial Public Class Form1
         Me.btnCrossFade.Image = CType(resources.GetObject("btnCrossFade.Image"), System.Drawing.Image)
         Me.btnCrossFade.Location = New System.Drawing.Point(440, 408)
         Me.btnCrossFade.Name = "btnCrossFade"
-        Me.btnCrossFade.Size = New System.Drawing.Size(SCALE_ADJUST, 48)
+        Me.btnCrossFade.Size = New System.Drawing.Size(80, 48)
         Me.btnCrossFade.TabIndex = 8
         Me.btnCrossFade.Text = "Play/Mix"
         Me.btnCrossFade.TextAlign = System.Drawing.ContentAlignment.BottomCenter
@@ -767,7 +767,7 @@ Partial Public Class Form1
         Me.FaderValueBar.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.FaderValueBar.Cursor = System.Windows.Forms.Cursors.Hand
         Me.FaderValueBar.Font = New System.Drawing.Font("Microsoft Sans Serif", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.FaderValueBar.Location = New System.Drawing.Point(72, FAINT_ADJUST)
+        Me.FaderValueBar.Location = New System.Drawing.Point(72, 20)
         Me.FaderValueBar.Maximum = New Decimal(New Integer() {10, 0, 0, 0})
         Me.FaderValueBar.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
         Me.FaderValueBar.Name = "FaderValueBar"
@@ -1008,7 +1008,7 @@ Partial Public Class Form1
         'mnuSound18
         '
         Me.mnuSound18.Enabled = False
-        Me.mnuSound18.Index = FAINT_ADJUST
+        Me.mnuSound18.Index = 20
         Me.mnuSound18.Text = "18"
         Me.mnuSound18.Visible = False
         '
@@ -1043,7 +1043,7 @@ Partial Public Class Form1
         'mnuSound23
         '
         Me.mnuSound23.Enabled = False
-        Me.mnuSound23.Index = BANDS
+        Me.mnuSound23.Index = 25
         Me.mnuSound23.Text = "23"
         Me.mnuSound23.Visible = False
         '
@@ -1085,7 +1085,7 @@ Partial Public Class Form1
         'mnuAudioCD
         '
         Me.mnuAudioCD.Index = 3
-        Me.mnuAudioCD.Text = AUDIOCD_ADJUST
+        Me.mnuAudioCD.Text = "Audio CD"
         '
         'mnuArtwork
         '
@@ -1178,7 +1178,7 @@ Partial Public Class Form1
         Me.trkVolume.BackColor = System.Drawing.Color.Silver
         Me.trkVolume.Cursor = System.Windows.Forms.Cursors.Hand
         Me.trkVolume.Location = New System.Drawing.Point(448, 352)
-        Me.trkVolume.Maximum = EFFECT_PRIORITY
+        Me.trkVolume.Maximum = 100
         Me.trkVolume.Name = "trkVolume"
         Me.trkVolume.Size = New System.Drawing.Size(152, 45)
         Me.trkVolume.TabIndex = 24
@@ -1195,7 +1195,7 @@ Partial Public Class Form1
         Me.Label2.Location = New System.Drawing.Point(448, 336)
         Me.Label2.Name = "Label2"
         Me.Label2.Size = New System.Drawing.Size(144, 16)
-        Me.Label2.TabIndex = BANDS
+        Me.Label2.TabIndex = 25
         Me.Label2.Text = "Master Volume"
         Me.Label2.TextAlign = System.Drawing.ContentAlignment.BottomCenter
         '
@@ -1203,7 +1203,7 @@ Partial Public Class Form1
         '
         Me.ToolTip.AutoPopDelay = 5000
         Me.ToolTip.InitialDelay = 500
-        Me.ToolTip.ReshowDelay = EFFECT_PRIORITY
+        Me.ToolTip.ReshowDelay = 100
         Me.ToolTip.ShowAlways = True
         '
         'btnScratch01
@@ -1243,7 +1243,7 @@ Partial Public Class Form1
         Me.btnScratch03.Location = New System.Drawing.Point(136, 48)
         Me.btnScratch03.Name = "btnScratch03"
         Me.btnScratch03.Size = New System.Drawing.Size(64, 24)
-        Me.btnScratch03.TabIndex = FADEIN_ADJUST
+        Me.btnScratch03.TabIndex = 30
         Me.btnScratch03.TabStop = False
         Me.btnScratch03.Text = "Scratch 03"
         Me.ToolTip.SetToolTip(Me.btnScratch03, "Add SCRATCH effect")
@@ -1383,7 +1383,7 @@ Partial Public Class Form1
         Me.btnScratch14.Location = New System.Drawing.Point(200, 72)
         Me.btnScratch14.Name = "btnScratch14"
         Me.btnScratch14.Size = New System.Drawing.Size(64, 24)
-        Me.btnScratch14.TabIndex = TAG_SIZE
+        Me.btnScratch14.TabIndex = 41
         Me.btnScratch14.TabStop = False
         Me.btnScratch14.Text = "Scratch 14"
         Me.ToolTip.SetToolTip(Me.btnScratch14, "Add SCRATCH effect")
@@ -1467,7 +1467,7 @@ Partial Public Class Form1
         Me.btnStop.Location = New System.Drawing.Point(280, 412)
         Me.btnStop.Name = "btnStop"
         Me.btnStop.Size = New System.Drawing.Size(64, 40)
-        Me.btnStop.TabIndex = FADEIN_ADJUST
+        Me.btnStop.TabIndex = 30
         Me.btnStop.Text = "Stop"
         Me.btnStop.TextAlign = System.Drawing.ContentAlignment.BottomCenter
         Me.ToolTip.SetToolTip(Me.btnStop, "Stop all playback")
@@ -1610,7 +1610,7 @@ Partial Public Class Form1
         Me.gboxInternet.Font = New System.Drawing.Font("Verdana", 8.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.gboxInternet.Location = New System.Drawing.Point(272, 248)
         Me.gboxInternet.Name = "gboxInternet"
-        Me.gboxInternet.Size = New System.Drawing.Size(336, SCALE_ADJUST)
+        Me.gboxInternet.Size = New System.Drawing.Size(336, 80)
         Me.gboxInternet.TabIndex = 37
         Me.gboxInternet.TabStop = False
         Me.gboxInternet.Text = "[  Internet Search  ]"
