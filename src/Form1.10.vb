@@ -332,11 +332,11 @@ Partial Public Class Form1
                 '
                 ' === Amplify the bands for Visual1 display control
                 '
-                BandOut(i1) = sMax1 * ((1 + i1 * BOOST_ADJUST) * 80)
+                BandOut(i1) = sMax1 * ((1 + i1 * BOOST_ADJUST) * SCALE_ADJUST)
 
-                ' BandOut was scaled by (1 + i1 * BOOST_ADJUST) * 80, so a band-0 maximum of 0.25
-                ' gives 20. A bar above its peak raises the peak only when it is over 4, and a bar
-                ' under 1 is lifted to 1.
+                ' BandOut was scaled by (1 + i1 * BOOST_ADJUST) * SCALE_ADJUST, so a band-0
+                ' maximum of 0.25 gives 20. A bar above its peak raises the peak only when it is
+                ' over 4, and a bar under 1 is lifted to 1.
                 If BandOut(i1) > Peak1(i1) Then
                     '
                     ' === Peak display falls down at a steady rate ---+
@@ -458,7 +458,7 @@ Partial Public Class Form1
                 '
                 ' === Amplify the bands for Visual2 display control
                 '
-                BandOut(i4) = sMax2 * ((1 + i4 * BOOST_ADJUST) * 80)
+                BandOut(i4) = sMax2 * ((1 + i4 * BOOST_ADJUST) * SCALE_ADJUST)
 
                 If BandOut(i4) > Peak2(i4) Then
                     '
@@ -580,24 +580,23 @@ Partial Public Class Form1
 
             ' The second group runs even if the first one just started a sample, because
             ' bInBetween is not read again. Two different samples can start in one call, but not
-            ' the same one twice, since each has its own IsActive check. FAINT_ADJUST must be a
-            ' valid BandOut index (0–24).
-            If BandOut(FAINT_ADJUST) >= iRemixBeat Or BandOut(22) >= iRemixBeat Or BandOut(24) >= iRemixBeat Then
+            ' the same one twice, since each has its own IsActive check.
+            If BandOut(20) >= iRemixBeat Or BandOut(22) >= iRemixBeat Or BandOut(24) >= iRemixBeat Then
                 iRemixSound = CShort(Rnd() * 10)
 
-                If iRemixSound >= 0 And iRemixSound <= 1 And (BandOut(FAINT_ADJUST) >= (iRemixBeat + 0) Or BandOut(22) >= (iRemixBeat + 0) Or BandOut(24) >= (iRemixBeat + 0)) And Bass.BASS_ChannelIsActive(hRemix01) = 0 Then
+                If iRemixSound >= 0 And iRemixSound <= 1 And (BandOut(20) >= (iRemixBeat + 0) Or BandOut(22) >= (iRemixBeat + 0) Or BandOut(24) >= (iRemixBeat + 0)) And Bass.BASS_ChannelIsActive(hRemix01) = 0 Then
                     Bass.BASS_ChannelPlay(hRemix01, 1) '00.wav
                 End If
 
-                If iRemixSound >= 2 And iRemixSound <= 3 And (BandOut(FAINT_ADJUST) >= (iRemixBeat + 0 + REMIX_ADJUST) Or BandOut(22) >= (iRemixBeat + 0 + REMIX_ADJUST) Or BandOut(24) >= (iRemixBeat + 0 + REMIX_ADJUST)) And Bass.BASS_ChannelIsActive(hRemix02) = 0 Then
+                If iRemixSound >= 2 And iRemixSound <= 3 And (BandOut(20) >= (iRemixBeat + 0 + REMIX_ADJUST) Or BandOut(22) >= (iRemixBeat + 0 + REMIX_ADJUST) Or BandOut(24) >= (iRemixBeat + 0 + REMIX_ADJUST)) And Bass.BASS_ChannelIsActive(hRemix02) = 0 Then
                     Bass.BASS_ChannelPlay(hRemix02, 1) '04.wav
                 End If
 
-                If iRemixSound >= 4 And iRemixSound <= 5 And (BandOut(FAINT_ADJUST) >= (iRemixBeat + 0 + (REMIX_ADJUST * 2)) Or BandOut(22) >= (iRemixBeat + 0 + (REMIX_ADJUST * 2)) Or BandOut(24) >= (iRemixBeat + 0 + (REMIX_ADJUST * 2))) And Bass.BASS_ChannelIsActive(hRemix03) = 0 Then
+                If iRemixSound >= 4 And iRemixSound <= 5 And (BandOut(20) >= (iRemixBeat + 0 + (REMIX_ADJUST * 2)) Or BandOut(22) >= (iRemixBeat + 0 + (REMIX_ADJUST * 2)) Or BandOut(24) >= (iRemixBeat + 0 + (REMIX_ADJUST * 2))) And Bass.BASS_ChannelIsActive(hRemix03) = 0 Then
                     Bass.BASS_ChannelPlay(hRemix03, 1) '08.wav
                 End If
 
-                If iRemixSound >= 6 And iRemixSound <= 7 And (BandOut(FAINT_ADJUST) >= (iRemixBeat + 0 + (REMIX_ADJUST * 3)) Or BandOut(22) >= (iRemixBeat + 0 + (REMIX_ADJUST * 3)) Or BandOut(24) >= (iRemixBeat + 0 + (REMIX_ADJUST * 3))) And Bass.BASS_ChannelIsActive(hRemix04) = 0 Then
+                If iRemixSound >= 6 And iRemixSound <= 7 And (BandOut(20) >= (iRemixBeat + 0 + (REMIX_ADJUST * 3)) Or BandOut(22) >= (iRemixBeat + 0 + (REMIX_ADJUST * 3)) Or BandOut(24) >= (iRemixBeat + 0 + (REMIX_ADJUST * 3))) And Bass.BASS_ChannelIsActive(hRemix04) = 0 Then
                     Bass.BASS_ChannelPlay(hRemix04, 1) '12.wav
                 End If
             End If

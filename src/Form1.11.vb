@@ -490,9 +490,7 @@ Partial Public Class Form1
         If i <> 19 Then
             Me.mnuSound19.Checked = False
         End If
-        ' FAINT_ADJUST is 20 here. Changing that constant would change which item this
-        ' compares against.
-        If i <> FAINT_ADJUST Then
+        If i <> 20 Then
             Me.mnuSound20.Checked = False
         End If
         If i <> 21 Then
@@ -620,8 +618,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub mnuSound20_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuSound20.Click
-        ' FAINT_ADJUST stands in for item 20 here, so it must stay 20.
-        UncheckSounds(FAINT_ADJUST)
+        UncheckSounds(20)
         Me.mnuSound20.Checked = Not Me.mnuSound20.Checked
     End Sub
 
@@ -647,8 +644,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub mnuSound25_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuSound25.Click
-        ' BANDS stands in for item 25 here, so it must stay 25.
-        UncheckSounds(BANDS)
+        UncheckSounds(25)
         Me.mnuSound25.Checked = Not Me.mnuSound25.Checked
 
     End Sub

@@ -163,21 +163,21 @@ Partial Public Class Form1
         Bass.BASS_ChannelSlideAttributes(hDeck1, -1, -2, -101, 2000)
         ' Only the handle variable is replaced. The slide started above keeps running on the
         ' previous stream while this new one plays sNameFull1 from the start.
-        hDeck1 = Bass.BASS_StreamCreateFile(0, sNameFull1, 0, 0, 262400)
+        hDeck1 = Bass.BASS_StreamCreateFile(0, sNameFull1, 0, 0, MP3STREAM_ADJUST)
         Bass.BASS_ChannelPlay(hDeck1, 0)
     End Sub
 
     Private Sub btnRestart2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRestart2.Click
 
         Bass.BASS_ChannelSlideAttributes(hDeck2, -1, -2, -101, 2000)
-        hDeck2 = Bass.BASS_StreamCreateFile(0, sNameFull2, 0, 0, 262400)
+        hDeck2 = Bass.BASS_StreamCreateFile(0, sNameFull2, 0, 0, MP3STREAM_ADJUST)
         Bass.BASS_ChannelPlay(hDeck2, 0)
     End Sub
 
     Private Sub btnEnd1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnEnd1.Click
 
         Bass.BASS_ChannelSlideAttributes(hDeck1, -1, -2, -101, 2000)
-        hDeck1 = Bass.BASS_StreamCreateFile(0, sNameFull1, 0, 0, 262400)
+        hDeck1 = Bass.BASS_StreamCreateFile(0, sNameFull1, 0, 0, MP3STREAM_ADJUST)
         Bass.BASS_ChannelPlay(hDeck1, 0)
         ' Positions in seconds, converted to bytes. For example, lDuration1 = 240 and
         ' FaderValueBar.Value = 10 give 210 s, which is 30 s before the end. The track must be
@@ -193,7 +193,7 @@ Partial Public Class Form1
     Private Sub btnEnd2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnEnd2.Click
 
         Bass.BASS_ChannelSlideAttributes(hDeck2, -1, -2, -101, 2000)
-        hDeck2 = Bass.BASS_StreamCreateFile(0, sNameFull2, 0, 0, 262400)
+        hDeck2 = Bass.BASS_StreamCreateFile(0, sNameFull2, 0, 0, MP3STREAM_ADJUST)
         Bass.BASS_ChannelPlay(hDeck2, 0)
         ' Same as deck 1. For example, lDuration2 = 180 and FaderValueBar.Value = 5 give 155 s.
         Bass.BASS_ChannelSetPosition(hDeck2, _
@@ -229,14 +229,14 @@ Partial Public Class Form1
         ' overwritten while it still plays.
         Bass.BASS_ChannelStop(hRewind1)
         Bass.BASS_StreamFree(hRewind1)
-        hRewind1 = Bass.BASS_StreamCreateFile(0, sFile, 0, 0, 262400)
+        hRewind1 = Bass.BASS_StreamCreateFile(0, sFile, 0, 0, MP3STREAM_ADJUST)
         ' Only the volume is set; frequency and pan are left unchanged.
         Bass.BASS_ChannelSetAttributes(hRewind1, -1, SOUND_VOLUME, -101)
         Bass.BASS_ChannelPlay(hRewind1, 0)
         iRewind1 = 5
         ' The sliding deck stream is not freed. Its handle is replaced, and the track starts over
         ' from the beginning under the rewind sound.
-        hDeck1 = Bass.BASS_StreamCreateFile(0, sNameFull1, 0, 0, 262400)
+        hDeck1 = Bass.BASS_StreamCreateFile(0, sNameFull1, 0, 0, MP3STREAM_ADJUST)
         Bass.BASS_ChannelPlay(hDeck1, 0)
 
 
@@ -262,12 +262,12 @@ Partial Public Class Form1
         btnRewind2.ForeColor = System.Drawing.Color.FromName("Red")
         Bass.BASS_ChannelStop(hRewind2)
         Bass.BASS_StreamFree(hRewind2)
-        hRewind2 = Bass.BASS_StreamCreateFile(0, sFile, 0, 0, 262400)
+        hRewind2 = Bass.BASS_StreamCreateFile(0, sFile, 0, 0, MP3STREAM_ADJUST)
         Bass.BASS_ChannelSetAttributes(hRewind2, -1, SOUND_VOLUME, -101)
         Bass.BASS_ChannelPlay(hRewind2, 0)
         ' Set each time the rewind sound starts; deck 2 keeps its own counter apart from deck 1.
         iRewind2 = 5
-        hDeck2 = Bass.BASS_StreamCreateFile(0, sNameFull2, 0, 0, 262400)
+        hDeck2 = Bass.BASS_StreamCreateFile(0, sNameFull2, 0, 0, MP3STREAM_ADJUST)
         Bass.BASS_ChannelPlay(hDeck2, 0)
 
     End Sub
@@ -287,10 +287,10 @@ Partial Public Class Form1
         btnApplause.ForeColor() = System.Drawing.Color.FromName("Red")
         Bass.BASS_ChannelStop(hApplause)
         Bass.BASS_StreamFree(hApplause)
-        hApplause = Bass.BASS_StreamCreateFile(0, sFile, 0, 0, 262400)
+        hApplause = Bass.BASS_StreamCreateFile(0, sFile, 0, 0, MP3STREAM_ADJUST)
         Bass.BASS_ChannelSetAttributes(hApplause, -1, SOUND_VOLUME, -101)
         Bass.BASS_ChannelPlay(hApplause, 0)
-        iApplause = SOUND_VOLUME
+        iApplause = 50
     End Sub
 
     Private Sub btnCrowd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCrowd.Click
@@ -308,10 +308,10 @@ Partial Public Class Form1
         btnCrowd.ForeColor() = System.Drawing.Color.FromName("Red")
         Bass.BASS_ChannelStop(hCrowd)
         Bass.BASS_StreamFree(hCrowd)
-        hCrowd = Bass.BASS_StreamCreateFile(0, sFile, 0, 0, 262400)
+        hCrowd = Bass.BASS_StreamCreateFile(0, sFile, 0, 0, MP3STREAM_ADJUST)
         Bass.BASS_ChannelSetAttributes(hCrowd, -1, SOUND_VOLUME, -101)
         Bass.BASS_ChannelPlay(hCrowd, 0)
-        iCrowd = SOUND_VOLUME
+        iCrowd = 50
 
     End Sub
 
@@ -415,7 +415,7 @@ Partial Public Class Form1
         btnSpeech1.ForeColor = System.Drawing.Color.FromName("Red")
         Bass.BASS_ChannelStop(hSpeech1)
         Bass.BASS_StreamFree(hSpeech1)
-        hSpeech1 = Bass.BASS_StreamCreateFile(0, sFile, 0, 0, 262400)
+        hSpeech1 = Bass.BASS_StreamCreateFile(0, sFile, 0, 0, MP3STREAM_ADJUST)
         Bass.BASS_ChannelSetAttributes(hSpeech1, -1, SOUND_VOLUME, -101)
         Bass.BASS_ChannelPlay(hSpeech1, 0)
 
@@ -433,7 +433,7 @@ Partial Public Class Form1
         btnSpeech2.ForeColor = System.Drawing.Color.FromName("Red")
         Bass.BASS_ChannelStop(hSpeech2)
         Bass.BASS_StreamFree(hSpeech2)
-        hSpeech2 = Bass.BASS_StreamCreateFile(0, sFile, 0, 0, 262400)
+        hSpeech2 = Bass.BASS_StreamCreateFile(0, sFile, 0, 0, MP3STREAM_ADJUST)
         Bass.BASS_ChannelSetAttributes(hSpeech2, -1, SOUND_VOLUME, -101)
         Bass.BASS_ChannelPlay(hSpeech2, 0)
 
@@ -451,7 +451,7 @@ Partial Public Class Form1
         btnSpeech3.ForeColor = System.Drawing.Color.FromName("Red")
         Bass.BASS_ChannelStop(hSpeech3)
         Bass.BASS_StreamFree(hSpeech3)
-        hSpeech3 = Bass.BASS_StreamCreateFile(0, sFile, 0, 0, 262400)
+        hSpeech3 = Bass.BASS_StreamCreateFile(0, sFile, 0, 0, MP3STREAM_ADJUST)
         Bass.BASS_ChannelSetAttributes(hSpeech3, -1, SOUND_VOLUME, -101)
         Bass.BASS_ChannelPlay(hSpeech3, 0)
 
@@ -468,7 +468,7 @@ Partial Public Class Form1
         btnSpeech4.ForeColor = System.Drawing.Color.FromName("Red")
         Bass.BASS_ChannelStop(hSpeech4)
         Bass.BASS_StreamFree(hSpeech4)
-        hSpeech4 = Bass.BASS_StreamCreateFile(0, sFile, 0, 0, 262400)
+        hSpeech4 = Bass.BASS_StreamCreateFile(0, sFile, 0, 0, MP3STREAM_ADJUST)
         Bass.BASS_ChannelSetAttributes(hSpeech4, -1, SOUND_VOLUME, -101)
         Bass.BASS_ChannelPlay(hSpeech4, 0)
 
@@ -485,7 +485,7 @@ Partial Public Class Form1
         btnSpeech5.ForeColor = System.Drawing.Color.FromName("Red")
         Bass.BASS_ChannelStop(hSpeech5)
         Bass.BASS_StreamFree(hSpeech5)
-        hSpeech5 = Bass.BASS_StreamCreateFile(0, sFile, 0, 0, 262400)
+        hSpeech5 = Bass.BASS_StreamCreateFile(0, sFile, 0, 0, MP3STREAM_ADJUST)
         Bass.BASS_ChannelSetAttributes(hSpeech5, -1, SOUND_VOLUME, -101)
         Bass.BASS_ChannelPlay(hSpeech5, 0)
 
@@ -645,14 +645,14 @@ Partial Public Class Form1
         bReverb1 = Not bReverb1
         If Not bReverb1 Then
             ' The removal runs even when hDeck1 is zero.
-            Bass.BASS_FX_DSP_Remove(hDeck1, 6)
+            Bass.BASS_FX_DSP_Remove(hDeck1, BASS_FX_DSPTYPE.BASS_FX_DSP_REVERB)
             btnReverb1.ForeColor = System.Drawing.Color.FromName("Black")
             Exit Sub
         End If
         ' With no deck stream (hDeck1 zero), no effect is set. The button still turns red and
         ' bReverb1 stays True.
         If hDeck1 Then
-            Bass.BASS_FX_DSP_Set(hDeck1, 6, EFFECT_PRIORITY)
+            Bass.BASS_FX_DSP_Set(hDeck1, BASS_FX_DSPTYPE.BASS_FX_DSP_REVERB, EFFECT_PRIORITY)
         End If
         btnReverb1.ForeColor = System.Drawing.Color.FromName("Red")
 

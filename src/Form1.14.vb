@@ -150,9 +150,8 @@ Partial Public Class Form1
         If bWah1 = False Then
             Bass.BASS_FX_DSP_Remove(hDeck1, BASS_FX_DSPTYPE.BASS_FX_DSP_AUTOWAH)
             btnWah1.ForeColor = Color.FromName("Black")
-            ' Puts the volume back to 100 (the value of EFFECT_PRIORITY) and leaves frequency (-1)
-            ' and pan (-101) as they are. Changing EFFECT_PRIORITY would change this volume too.
-            Bass.BASS_ChannelSetAttributes(hDeck1, -1, EFFECT_PRIORITY, -101)
+            ' Puts the volume back to 100 and leaves frequency (-1) and pan (-101) as they are.
+            Bass.BASS_ChannelSetAttributes(hDeck1, -1, 100, -101)
         Else
             If Not hDeck1 = 0 Then
                 ' Lowers the volume to 60 before the wah is added, leaving frequency and pan
@@ -168,9 +167,8 @@ Partial Public Class Form1
         If bWah2 = False Then
             Bass.BASS_FX_DSP_Remove(hDeck2, BASS_FX_DSPTYPE.BASS_FX_DSP_AUTOWAH)
             btnWah2.ForeColor = Color.FromName("Black")
-            ' Deck 2 gets the same volume restore as deck 1, and shares the same tie to
-            ' EFFECT_PRIORITY.
-            Bass.BASS_ChannelSetAttributes(hDeck2, -1, EFFECT_PRIORITY, -101)
+            ' Deck 2 gets the same volume restore as deck 1.
+            Bass.BASS_ChannelSetAttributes(hDeck2, -1, 100, -101)
         Else
             If Not hDeck2 = 0 Then
                 Bass.BASS_ChannelSetAttributes(hDeck2, -1, 60, -101)

@@ -324,7 +324,7 @@ Partial Public Class Form1
 
             ' load track
             If hDeck1 <> 0 Then Bass.BASS_StreamFree(hDeck1)
-            hDeck1 = Bass.BASS_StreamCreateFile(0, sNameFull1, 0, 0, 262400)
+            hDeck1 = Bass.BASS_StreamCreateFile(0, sNameFull1, 0, 0, MP3STREAM_ADJUST)
             ' If neither the file stream nor the CD stream is created, hDeck1 stays 0. The next
             ' call on this deck then loads a new track.
             If hDeck1 = 0 Then
@@ -337,7 +337,7 @@ Partial Public Class Form1
                     ' example, "D:\Track05.cda" gives "05", so n = 5 and BASS track index 4. The
                     ' name must have two digits before the extension.
                     Dim n As Integer = Int(Mid(sNameFull1, InStr(LCase(sNameFull1), ".cda") - 2, 2)) ' n=track number
-                    hDeck1 = Bass.BASS_CD_StreamCreate(0, n - 1, 262400) ' channel 0, track "n"-1 (0-based)
+                    hDeck1 = Bass.BASS_CD_StreamCreate(0, n - 1, CDSTREAM_ADJUST) ' channel 0, track "n"-1 (0-based)
                 End If
 
             End If
@@ -350,18 +350,17 @@ Partial Public Class Form1
             ' start quieter while the other deck fades out
             If bFadingOut2 Then
                 If hDeck2 <> 0 Then
-                    Debug.WriteLine("Deck1 volume start=" & ((100 / (FaderValueBar.Value * 1000 / Timer1.Interval)) + 30))
+                    Debug.WriteLine("Deck1 volume start=" & ((100 / (FaderValueBar.Value * 1000 / Timer1.Interval)) + FADEIN_ADJUST))
                     ' The start volume is 100 divided by the number of timer ticks in the fade,
                     ' plus 30. For example, a fader value of 5 with a 100 ms interval gives
                     ' 5*1000/100 = 50 ticks, so 100/50 + 30 = 32. The fader value must be nonzero
                     ' here, or the division by zero throws.
-                    Bass.BASS_ChannelSetAttributes(hDeck1, -1, CInt((100 / (FaderValueBar.Value * 1000 / Timer1.Interval)) + 30), -101) ' -1 means leave the frequency as it is
+                    Bass.BASS_ChannelSetAttributes(hDeck1, -1, CInt((100 / (FaderValueBar.Value * 1000 / Timer1.Interval)) + FADEIN_ADJUST), -101) ' -1 means leave the frequency as it is
                 Else
                     Debug.WriteLine("Deck1 volume start=100")
-                    ' The other deck is marked as fading but has no stream, so start at 100, the
-                    ' value of EFFECT_PRIORITY. When the other deck is not fading, the volume is
-                    ' not set here at all.
-                    Bass.BASS_ChannelSetAttributes(hDeck1, -1, EFFECT_PRIORITY, -101) ' -1 means leave the frequency as it is
+                    ' The other deck is marked as fading but has no stream, so start at 100. When
+                    ' the other deck is not fading, the volume is not set here at all.
+                    Bass.BASS_ChannelSetAttributes(hDeck1, -1, 100, -101) ' -1 means leave the frequency as it is
                 End If
             End If
 
@@ -394,14 +393,14 @@ Partial Public Class Form1
             Next
 
             ' start last effect during load
-            If bReverb1 Then Bass.BASS_FX_DSP_Set(hDeck1, 6, EFFECT_PRIORITY)
-            If bEcho11 Then Bass.BASS_FX_DSP_Set(hDeck1, 2, EFFECT_PRIORITY)
-            If bEcho12 Then Bass.BASS_FX_DSP_Set(hDeck1, 11, EFFECT_PRIORITY)
-            If bEcho13 Then Bass.BASS_FX_DSP_Set(hDeck1, 13, EFFECT_PRIORITY)
-            If bFlanger1 Then Bass.BASS_FX_DSP_Set(hDeck1, 3, EFFECT_PRIORITY)
-            If bChorus1 Then Bass.BASS_FX_DSP_Set(hDeck1, 14, EFFECT_PRIORITY)
-            If bPhaser1 Then Bass.BASS_FX_DSP_Set(hDeck1, 12, EFFECT_PRIORITY)
-            If bWah1 Then Bass.BASS_FX_DSP_Set(hDeck1, 10, EFFECT_PRIORITY)
+            If bReverb1 Then Bass.BASS_FX_DSP_Set(hDeck1, BASS_FX_DSPTYPE.BASS_FX_DSP_REVERB, EFFECT_PRIORITY)
+            If bEcho11 Then Bass.BASS_FX_DSP_Set(hDeck1, BASS_FX_DSPTYPE.BASS_FX_DSP_ECHO, EFFECT_PRIORITY)
+            If bEcho12 Then Bass.BASS_FX_DSP_Set(hDeck1, BASS_FX_DSPTYPE.BASS_FX_DSP_ECHO2, EFFECT_PRIORITY)
+            If bEcho13 Then Bass.BASS_FX_DSP_Set(hDeck1, BASS_FX_DSPTYPE.BASS_FX_DSP_ECHO3, EFFECT_PRIORITY)
+            If bFlanger1 Then Bass.BASS_FX_DSP_Set(hDeck1, BASS_FX_DSPTYPE.BASS_FX_DSP_FLANGER, EFFECT_PRIORITY)
+            If bChorus1 Then Bass.BASS_FX_DSP_Set(hDeck1, BASS_FX_DSPTYPE.BASS_FX_DSP_CHORUS, EFFECT_PRIORITY)
+            If bPhaser1 Then Bass.BASS_FX_DSP_Set(hDeck1, BASS_FX_DSPTYPE.BASS_FX_DSP_PHASER, EFFECT_PRIORITY)
+            If bWah1 Then Bass.BASS_FX_DSP_Set(hDeck1, BASS_FX_DSPTYPE.BASS_FX_DSP_AUTOWAH, EFFECT_PRIORITY)
 
             ' reset hidden fades
             bFadingOut1 = False
@@ -464,7 +463,7 @@ Partial Public Class Form1
 
             ' load track
             If hDeck2 <> 0 Then Bass.BASS_StreamFree(hDeck2)
-            hDeck2 = Bass.BASS_StreamCreateFile(0, sNameFull2, 0, 0, 262400)
+            hDeck2 = Bass.BASS_StreamCreateFile(0, sNameFull2, 0, 0, MP3STREAM_ADJUST)
             If hDeck2 = 0 Then
                 Debug.WriteLine("StreamCreateFile error=" & Bass.BASS_ErrorGetCode)
 
@@ -472,7 +471,7 @@ Partial Public Class Form1
                 If InStr(LCase(sNameFull2), ".cda") > 0 Then
                     Debug.WriteLine("Access CD by track number...")
                     Dim n As Integer = Int(Mid(sNameFull2, InStr(LCase(sNameFull2), ".cda") - 2, 2)) ' n=track number
-                    hDeck2 = Bass.BASS_CD_StreamCreate(0, n - 1, 262400) ' channel 0, track "n"-1 (0-based)
+                    hDeck2 = Bass.BASS_CD_StreamCreate(0, n - 1, CDSTREAM_ADJUST) ' channel 0, track "n"-1 (0-based)
                 End If
 
             End If
@@ -485,13 +484,13 @@ Partial Public Class Form1
             ' start quieter while the other deck fades out
             If bFadingOut1 Then
                 If hDeck1 <> 0 Then
-                    Debug.WriteLine("Deck2 volume start=" & ((100 / (FaderValueBar.Value * 1000 / Timer1.Interval)) + 30))
+                    Debug.WriteLine("Deck2 volume start=" & ((100 / (FaderValueBar.Value * 1000 / Timer1.Interval)) + FADEIN_ADJUST))
                     ' Same start-volume formula as deck 1, driven by deck 1's fade flag. A fader
                     ' value of 5 with a 100 ms interval starts deck 2 at 32.
-                    Bass.BASS_ChannelSetAttributes(hDeck2, -1, CInt((100 / (FaderValueBar.Value * 1000 / Timer1.Interval)) + 30), -101) ' -1 means leave the frequency as it is
+                    Bass.BASS_ChannelSetAttributes(hDeck2, -1, CInt((100 / (FaderValueBar.Value * 1000 / Timer1.Interval)) + FADEIN_ADJUST), -101) ' -1 means leave the frequency as it is
                 Else
                     Debug.WriteLine("Deck2 volume start=100")
-                    Bass.BASS_ChannelSetAttributes(hDeck2, -1, EFFECT_PRIORITY, -101) ' -1 means leave the frequency as it is
+                    Bass.BASS_ChannelSetAttributes(hDeck2, -1, 100, -101) ' -1 means leave the frequency as it is
 
                 End If
             End If
@@ -526,14 +525,14 @@ Partial Public Class Form1
             Next
 
             ' start last effect during load
-            If bReverb2 Then Bass.BASS_FX_DSP_Set(hDeck2, 6, EFFECT_PRIORITY)
-            If bEcho21 Then Bass.BASS_FX_DSP_Set(hDeck2, 2, EFFECT_PRIORITY)
-            If bEcho22 Then Bass.BASS_FX_DSP_Set(hDeck2, 11, EFFECT_PRIORITY)
-            If bEcho23 Then Bass.BASS_FX_DSP_Set(hDeck2, 13, EFFECT_PRIORITY)
-            If bFlanger2 Then Bass.BASS_FX_DSP_Set(hDeck2, 3, EFFECT_PRIORITY)
-            If bChorus2 Then Bass.BASS_FX_DSP_Set(hDeck2, 14, EFFECT_PRIORITY)
-            If bPhaser2 Then Bass.BASS_FX_DSP_Set(hDeck2, 12, EFFECT_PRIORITY)
-            If bWah2 Then Bass.BASS_FX_DSP_Set(hDeck2, 10, EFFECT_PRIORITY)
+            If bReverb2 Then Bass.BASS_FX_DSP_Set(hDeck2, BASS_FX_DSPTYPE.BASS_FX_DSP_REVERB, EFFECT_PRIORITY)
+            If bEcho21 Then Bass.BASS_FX_DSP_Set(hDeck2, BASS_FX_DSPTYPE.BASS_FX_DSP_ECHO, EFFECT_PRIORITY)
+            If bEcho22 Then Bass.BASS_FX_DSP_Set(hDeck2, BASS_FX_DSPTYPE.BASS_FX_DSP_ECHO2, EFFECT_PRIORITY)
+            If bEcho23 Then Bass.BASS_FX_DSP_Set(hDeck2, BASS_FX_DSPTYPE.BASS_FX_DSP_ECHO3, EFFECT_PRIORITY)
+            If bFlanger2 Then Bass.BASS_FX_DSP_Set(hDeck2, BASS_FX_DSPTYPE.BASS_FX_DSP_FLANGER, EFFECT_PRIORITY)
+            If bChorus2 Then Bass.BASS_FX_DSP_Set(hDeck2, BASS_FX_DSPTYPE.BASS_FX_DSP_CHORUS, EFFECT_PRIORITY)
+            If bPhaser2 Then Bass.BASS_FX_DSP_Set(hDeck2, BASS_FX_DSPTYPE.BASS_FX_DSP_PHASER, EFFECT_PRIORITY)
+            If bWah2 Then Bass.BASS_FX_DSP_Set(hDeck2, BASS_FX_DSPTYPE.BASS_FX_DSP_AUTOWAH, EFFECT_PRIORITY)
 
             ' reset hidden fades
             bFadingOut2 = False

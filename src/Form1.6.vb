@@ -271,14 +271,14 @@ Partial Public Class Form1
             ' lDuration1.
             If Bass.BASS_ChannelIsActive(hDeck1) = 0 Or at >= lDuration1 Then
                 ' DSP effects are removed while the handle is still valid, before StreamFree.
-                If bReverb1 = True Then Bass.BASS_FX_DSP_Remove(hDeck1, 6)
-                If bEcho11 = True Then Bass.BASS_FX_DSP_Remove(hDeck1, 2)
-                If bEcho12 = True Then Bass.BASS_FX_DSP_Remove(hDeck1, 11)
-                If bEcho13 = True Then Bass.BASS_FX_DSP_Remove(hDeck1, 13)
-                If bFlanger1 = True Then Bass.BASS_FX_DSP_Remove(hDeck1, 3)
-                If bChorus1 = True Then Bass.BASS_FX_DSP_Remove(hDeck1, 14)
-                If bPhaser1 = True Then Bass.BASS_FX_DSP_Remove(hDeck1, 12)
-                If bWah1 = True Then Bass.BASS_FX_DSP_Remove(hDeck1, 10)
+                If bReverb1 = True Then Bass.BASS_FX_DSP_Remove(hDeck1, BASS_FX_DSPTYPE.BASS_FX_DSP_REVERB)
+                If bEcho11 = True Then Bass.BASS_FX_DSP_Remove(hDeck1, BASS_FX_DSPTYPE.BASS_FX_DSP_ECHO)
+                If bEcho12 = True Then Bass.BASS_FX_DSP_Remove(hDeck1, BASS_FX_DSPTYPE.BASS_FX_DSP_ECHO2)
+                If bEcho13 = True Then Bass.BASS_FX_DSP_Remove(hDeck1, BASS_FX_DSPTYPE.BASS_FX_DSP_ECHO3)
+                If bFlanger1 = True Then Bass.BASS_FX_DSP_Remove(hDeck1, BASS_FX_DSPTYPE.BASS_FX_DSP_FLANGER)
+                If bChorus1 = True Then Bass.BASS_FX_DSP_Remove(hDeck1, BASS_FX_DSPTYPE.BASS_FX_DSP_CHORUS)
+                If bPhaser1 = True Then Bass.BASS_FX_DSP_Remove(hDeck1, BASS_FX_DSPTYPE.BASS_FX_DSP_PHASER)
+                If bWah1 = True Then Bass.BASS_FX_DSP_Remove(hDeck1, BASS_FX_DSPTYPE.BASS_FX_DSP_AUTOWAH)
                 Bass.BASS_ChannelStop(hDeck1)
                 Bass.BASS_StreamFree(hDeck1)
                 GroupBox1.Text = DECK1_ADJUST
@@ -331,7 +331,7 @@ Partial Public Class Form1
                         Else
                             ' In the last 20 s a faint reading also starts the crossfade; with a
                             ' threshold of 1 the first faint tick is enough.
-                            If lDuration1 - at < 20 Then
+                            If lDuration1 - at < FAINT_ADJUST Then
                                 If Helper.SoundsFaint(hDeck1) Then lFaint1 += 1
                                 Debug.WriteLine("lFaint1=" & lFaint1)
                                 If lFaint1 >= 1 Then
@@ -350,14 +350,14 @@ Partial Public Class Form1
         If hDeck2 <> 0 And bPaused = False Then
             at = Helper.BASS_ChannelGetPositionSeconds(hDeck2)
             If Bass.BASS_ChannelIsActive(hDeck2) = 0 Or at >= lDuration2 Then
-                If bReverb2 = True Then Bass.BASS_FX_DSP_Remove(hDeck2, 6)
-                If bEcho21 = True Then Bass.BASS_FX_DSP_Remove(hDeck2, 2)
-                If bEcho22 = True Then Bass.BASS_FX_DSP_Remove(hDeck2, 11)
-                If bEcho23 = True Then Bass.BASS_FX_DSP_Remove(hDeck2, 13)
-                If bFlanger2 = True Then Bass.BASS_FX_DSP_Remove(hDeck2, 3)
-                If bChorus2 = True Then Bass.BASS_FX_DSP_Remove(hDeck2, 14)
-                If bPhaser2 = True Then Bass.BASS_FX_DSP_Remove(hDeck2, 12)
-                If bWah2 = True Then Bass.BASS_FX_DSP_Remove(hDeck2, 10)
+                If bReverb2 = True Then Bass.BASS_FX_DSP_Remove(hDeck2, BASS_FX_DSPTYPE.BASS_FX_DSP_REVERB)
+                If bEcho21 = True Then Bass.BASS_FX_DSP_Remove(hDeck2, BASS_FX_DSPTYPE.BASS_FX_DSP_ECHO)
+                If bEcho22 = True Then Bass.BASS_FX_DSP_Remove(hDeck2, BASS_FX_DSPTYPE.BASS_FX_DSP_ECHO2)
+                If bEcho23 = True Then Bass.BASS_FX_DSP_Remove(hDeck2, BASS_FX_DSPTYPE.BASS_FX_DSP_ECHO3)
+                If bFlanger2 = True Then Bass.BASS_FX_DSP_Remove(hDeck2, BASS_FX_DSPTYPE.BASS_FX_DSP_FLANGER)
+                If bChorus2 = True Then Bass.BASS_FX_DSP_Remove(hDeck2, BASS_FX_DSPTYPE.BASS_FX_DSP_CHORUS)
+                If bPhaser2 = True Then Bass.BASS_FX_DSP_Remove(hDeck2, BASS_FX_DSPTYPE.BASS_FX_DSP_PHASER)
+                If bWah2 = True Then Bass.BASS_FX_DSP_Remove(hDeck2, BASS_FX_DSPTYPE.BASS_FX_DSP_AUTOWAH)
                 Bass.BASS_ChannelStop(hDeck2)
                 Bass.BASS_StreamFree(hDeck2)
                 GroupBox2.Text = DECK2_ADJUST
@@ -396,7 +396,7 @@ Partial Public Class Form1
                             GetNextTrack(False, False)
                             If Len(sNextPlay) > 0 Then CrossFade_2_to_1()
                         Else
-                            If lDuration2 - at < 20 Then
+                            If lDuration2 - at < FAINT_ADJUST Then
                                 If Helper.SoundsFaint(hDeck2) Then lFaint2 += 1
                                 Debug.WriteLine("lFaint2=" & lFaint2)
                                 If lFaint2 >= 1 Then

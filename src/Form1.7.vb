@@ -62,9 +62,9 @@ Partial Public Class Form1
         TreeView1.CheckBoxes = True
         ' The default "\" separator also occurs inside file paths, while "*" cannot appear in a
         ' Windows file name, so node paths split cleanly.
-        TreeView1.PathSeparator = "*"
+        TreeView1.PathSeparator = TREEVIEW_ADJUST
 
-        FaderValueBar.Value = 4
+        FaderValueBar.Value = CROSSFADE_DEFAULT
         mnuSoundAuto.Checked = True
         mnuSoundNone.Checked = False
         mnuBPM.Checked = False
@@ -137,7 +137,7 @@ Partial Public Class Form1
         End If
 
         ' set the global volume level
-        Bass.BASS_SetVolume(EFFECT_PRIORITY)
+        Bass.BASS_SetVolume(100)
         trkVolume.Value = Bass.BASS_GetVolume()
 
         ' BASS_WADSP_Init must run before BASS_WADSP_Load so the Winamp DSP plugin has a window

@@ -44,7 +44,7 @@ Partial Public Class Form1
             sLetter = Bass.BASS_CD_GetDriveLetter(iCurrent)
             If sLetter <> -1 Then
                 ' 65 is the character code of "A", so drive letter index 3 gives "D:\".
-                sVolumeName = Chr(sLetter + REMIX_VOLUME) & ":\"
+                sVolumeName = Chr(sLetter + 65) & ":\"
             Else
                 sVolumeName = ":\"
             End If
@@ -72,7 +72,7 @@ Partial Public Class Form1
 
                 sLetter = Bass.BASS_CD_GetDriveLetter(iCurrent)
                 If sLetter <> -1 Then
-                    sVolumeName = Chr(sLetter + REMIX_VOLUME) & ":\"
+                    sVolumeName = Chr(sLetter + 65) & ":\"
                 Else
                     sVolumeName = ":\"
                 End If
@@ -159,7 +159,7 @@ Partial Public Class Form1
             If Len(sTitle) > 0 Then
                 iLen = Bass.BASS_CD_GetDriveLetter(i)
                 If iLen <> -1 Then
-                    sVolumeName = Chr(iLen + REMIX_VOLUME) & ":\"
+                    sVolumeName = Chr(iLen + 65) & ":\"
                 Else
                     sVolumeName = ":\"
                 End If

@@ -15,13 +15,13 @@ Partial Public Class Form1
 
     Private Const TITLE_ADJUST As String = "Digital Music Jukebox v1.2 © 2007 R.Soltavo"
 
-    ' The amount of time to allow between a stream being loaded and "Playback" called
-    Private Const MP3STREAM_ADJUST As Int32 = 262400
+    ' The flags of the streams that are played: freed when they stop, with float samples
+    Private Const MP3STREAM_ADJUST As Int32 = BASSFlag.BASS_STREAM_AUTOFREE Or BASSFlag.BASS_SAMPLE_FLOAT
     ''' <summary>
-    ''' This holds the same value as MP3STREAM_ADJUST but is a separate constant, so the CD delay
-    ''' can be tuned without changing the MP3 one.
+    ''' This holds the same flags as MP3STREAM_ADJUST but is a separate constant, so the CD stream
+    ''' flags can be changed without changing the MP3 ones.
     ''' </summary>
-    Private Const CDSTREAM_ADJUST As Int32 = 262400
+    Private Const CDSTREAM_ADJUST As Int32 = BASSFlag.BASS_STREAM_AUTOFREE Or BASSFlag.BASS_SAMPLE_FLOAT
 
     Private Const SOUND_VOLUME As Int32 = 50
     Private Const CROSSFADE_DEFAULT As Int32 = 4
