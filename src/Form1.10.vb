@@ -652,13 +652,13 @@ Partial Public Class Form1
 
             ' Calls SearchTree with the group tag and True, the same call the Delete key uses,
             ' before building the new group.
-            SearchTree(DRAGDROP_ADJUST, True)
+            SearchTree(DRAGDROP_TEXT, True)
 
             Cursor.Current = Cursors.WaitCursor
 
-            tv = New TreeNode(DRAGDROP_ADJUST, 0, 0)
+            tv = New TreeNode(DRAGDROP_TEXT, 0, 0)
             tv.ForeColor = Color.FromName(NodeSelectedColour)
-            tv.Tag = DRAGDROP_ADJUST
+            tv.Tag = DRAGDROP_TEXT
             tv.Checked = True
 
             ' This is a substring test, so ".mp3" anywhere in the lowercased path passes. Other
@@ -734,7 +734,7 @@ Partial Public Class Form1
                 ' Tracks under an audio CD group are identified by the first 8 characters of the
                 ' parent Tag and are not looked up on disk. All other tracks are checked with Dir,
                 ' and a missing one is unchecked and turned red.
-                If Strings.Left(e.Node.Parent.Tag, 8) = AUDIOCD_ADJUST Then
+                If Strings.Left(e.Node.Parent.Tag, 8) = AUDIOCD_TEXT Then
 
                     If e.Node.Checked Then
                         e.Node.ForeColor = Color.FromName(NodeSelectedColour)
@@ -799,7 +799,7 @@ Partial Public Class Form1
             If TreeView1.SelectedNode.FullPath <> TreeView1.SelectedNode.Text Then
                 Debug.WriteLine("TAG=" & TreeView1.SelectedNode.Tag)
 
-                If Strings.Left(TreeView1.SelectedNode.Parent.Tag, 8) = AUDIOCD_ADJUST Then
+                If Strings.Left(TreeView1.SelectedNode.Parent.Tag, 8) = AUDIOCD_TEXT Then
 
                     If TreeView1.SelectedNode.Checked Then
                         TreeView1.SelectedNode.ForeColor = Color.FromName(NodeSelectedColour)

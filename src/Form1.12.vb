@@ -337,10 +337,10 @@ Partial Public Class Form1
                 ' wording, and the folder text is used only when none matched. GetNodeCount(False)
                 ' counts direct children only, so 12 tracks give "  [12 entries in folder]".
                 sMsg = ""
-                If Strings.Left(tnParent.Tag, 8) = AUDIOCD_ADJUST Then
+                If Strings.Left(tnParent.Tag, 8) = AUDIOCD_TEXT Then
                     sMsg = "  [" & tnParent.GetNodeCount(False) & " tracks on CD]"
                 End If
-                If InStr(tnParent.Tag, WMP_ADJUST) > 0 Then   'WMP
+                If InStr(tnParent.Tag, WMP_TEXT) > 0 Then   'WMP
                     sMsg = "  [" & tnParent.GetNodeCount(False) & " entries in Windows Media Player]"
                 End If
                 If InStr(tnParent.Tag, WMP_IMPORT) > 0 Then   'WMP
@@ -359,7 +359,7 @@ Partial Public Class Form1
                     sMsg = "  [" & tnParent.GetNodeCount(False) & " entries in folder]"
                 End If
                 ' CD nodes show the whole Tag before the count, not the getFileName result.
-                If Strings.Left(tnParent.Tag, 8) = AUDIOCD_ADJUST Then
+                If Strings.Left(tnParent.Tag, 8) = AUDIOCD_TEXT Then
                     tnParent.Text = tnParent.Tag & sMsg
                 Else
                     tnParent.Text = tnParent.Text & sMsg
@@ -490,10 +490,10 @@ Partial Public Class Form1
                 End If
 
                 sMsg = ""
-                If Strings.Left(tnParent.Tag, 8) = AUDIOCD_ADJUST Then
+                If Strings.Left(tnParent.Tag, 8) = AUDIOCD_TEXT Then
                     sMsg = "  [" & tnParent.GetNodeCount(False) & " tracks on CD]"
                 End If
-                If InStr(tnParent.Tag, WMP_ADJUST) > 0 Then   'WMP
+                If InStr(tnParent.Tag, WMP_TEXT) > 0 Then   'WMP
                     sMsg = "  [" & tnParent.GetNodeCount(False) & " entries in Windows Media Player]"
                 End If
                 If InStr(tnParent.Tag, WMP_IMPORT) > 0 Then   'WMP
@@ -511,7 +511,7 @@ Partial Public Class Form1
                 If Len(sMsg) = 0 Then
                     sMsg = "  [" & tnParent.GetNodeCount(False) & " entries in folder]"
                 End If
-                If Strings.Left(tnParent.Tag, 8) = AUDIOCD_ADJUST Then
+                If Strings.Left(tnParent.Tag, 8) = AUDIOCD_TEXT Then
                     tnParent.Text = tnParent.Tag & sMsg
                 Else
                     tnParent.Text = tnParent.Text & sMsg

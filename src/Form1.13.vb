@@ -5,7 +5,7 @@ Partial Public Class Form1
 
         Dim mp0 As WMPLib.WindowsMediaPlayer = New WMPLib.WindowsMediaPlayerClass
         Dim intCount1 As Int16
-        Dim i As WMPLib.IWMPMedia
+        Dim media As WMPLib.IWMPMedia
         Dim j As Int16
 
         intCount1 = 0
@@ -13,30 +13,30 @@ Partial Public Class Form1
         Cursor.Current = Cursors.WaitCursor
         TreeView1.CollapseAll()
         Dim pc As WMPLib.IWMPPlaylist = mp0.mediaCollection.getAll()
-        ' Removes an earlier node tagged WMP_ADJUST, if there is one, before the collection is
+        ' Removes an earlier node tagged WMP_TEXT, if there is one, before the collection is
         ' walked.
-        SearchTree(WMP_ADJUST, True)
+        SearchTree(WMP_TEXT, True)
         ' SearchTree puts the cursor back to Default when it finds nothing, so the wait cursor is
         ' set again here.
         Cursor.Current = Cursors.WaitCursor
-        Dim tv As New TreeNode(WMP_ADJUST, 0, 0)
+        Dim tv As New TreeNode(WMP_TEXT, 0, 0)
         tv.ForeColor = System.Drawing.Color.FromName(NodeUnselectedColour)
-        tv.Tag = WMP_ADJUST
+        tv.Tag = WMP_TEXT
         For k As Integer = 0 To (pc.count - 1)
             ' Get the file at index k.
-            i = pc.Item(k)
+            media = pc.Item(k)
             ' Only items that either attribute atom marks as a playlist are taken; everything else
             ' is ignored.
-            If i.getItemInfoByAtom(53) = "playlist" Or i.getItemInfoByAtom(26) = "playlist" Then
+            If media.getItemInfoByAtom(53) = "playlist" Or media.getItemInfoByAtom(26) = "playlist" Then
                 ' Only .wpl sources, matched case-insensitively, are taken, and only when the tree
                 ' has no node tagged with the same URL.
-                If InStr(LCase(i.sourceURL), ".wpl") > 0 Then
-                    If SearchTree(i.sourceURL, False) = True Then
+                If InStr(LCase(media.sourceURL), ".wpl") > 0 Then
+                    If SearchTree(media.sourceURL, False) = True Then
                         'Playlist already in list
                         Cursor.Current = Cursors.WaitCursor
                     Else
                         Cursor.Current = Cursors.WaitCursor
-                        AddWPL(i.sourceURL, False, True)
+                        AddWPL(media.sourceURL, False, True)
                         Cursor.Current = Cursors.WaitCursor
                     End If
                 End If

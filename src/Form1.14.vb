@@ -84,7 +84,7 @@ Partial Public Class Form1
             btnEcho23.ForeColor = Color.FromName("Red")
         End If
     End Sub
-    Private Sub bntFlanger1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFlanger1.Click
+    Private Sub btnFlanger1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFlanger1.Click
         bFlanger1 = Not bFlanger1
         If bFlanger1 = False Then
             Bass.BASS_FX_DSP_Remove(hDeck1, BASS_FX_DSPTYPE.BASS_FX_DSP_FLANGER)
@@ -125,7 +125,7 @@ Partial Public Class Form1
             btnChorus2.ForeColor = Color.FromName("Red")
         End If
     End Sub
-    Private Sub bntPhaser1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnPhaser1.Click
+    Private Sub btnPhaser1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnPhaser1.Click
         bPhaser1 = Not bPhaser1
         If bPhaser1 = False Then
             Bass.BASS_FX_DSP_Remove(hDeck1, BASS_FX_DSPTYPE.BASS_FX_DSP_PHASER)
@@ -273,7 +273,7 @@ Partial Public Class Form1
         ' The stream is freed before its handle is set to 0. Later toggles then see the deck as
         ' empty and do not touch a freed handle.
         Bass.BASS_StreamFree(hDeck1)
-        GroupBox1.Text = DECK1_ADJUST
+        GroupBox1.Text = DECK1_TEXT
         Mp3Tag1.Text = ""
         BPM1.Visible = False
         Start1.Text = ""
@@ -284,7 +284,7 @@ Partial Public Class Form1
         bCrossfading = False
         Bass.BASS_ChannelStop(hDeck2)
         Bass.BASS_StreamFree(hDeck2)
-        GroupBox2.Text = DECK2_ADJUST
+        GroupBox2.Text = DECK2_TEXT
         Mp3Tag2.Text = ""
         BPM2.Visible = False
         Start2.Text = ""

@@ -39,17 +39,17 @@ Partial Public Class Form1
     End Sub
 
     Private Sub mnuManual_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuManual.Click
-        Dim MANUAL_APP As New Process()
+        Dim manualApp As New Process()
         AppendLog("mnuManual_Click()")
         ' BaseDirectory ends with a separator. Shell execute opens the file with whatever program
         ' is associated with .rtf, or in the browser that BROWSER names.
         Dim manual As String = AppDomain.CurrentDomain.BaseDirectory & "Manual.rtf"
-        MANUAL_APP.StartInfo.FileName = Helper.Browser(manual)
-        If MANUAL_APP.StartInfo.FileName <> manual Then MANUAL_APP.StartInfo.Arguments = manual
-        MANUAL_APP.StartInfo.UseShellExecute = True
-        MANUAL_APP.StartInfo.ErrorDialog = False
-        MANUAL_APP.StartInfo.WindowStyle = ProcessWindowStyle.Normal
-        MANUAL_APP.Start()
+        manualApp.StartInfo.FileName = Helper.Browser(manual)
+        If manualApp.StartInfo.FileName <> manual Then manualApp.StartInfo.Arguments = manual
+        manualApp.StartInfo.UseShellExecute = True
+        manualApp.StartInfo.ErrorDialog = False
+        manualApp.StartInfo.WindowStyle = ProcessWindowStyle.Normal
+        manualApp.Start()
     End Sub
 
 #End Region
@@ -72,13 +72,13 @@ Partial Public Class Form1
 
         Cursor.Current = Cursors.WaitCursor
         TreeView1.CollapseAll()
-        SearchTree(ITUNES_ADJUST, True)
+        SearchTree(ITUNES_TEXT, True)
 
         Cursor.Current = Cursors.WaitCursor
 
-        Dim iTunesNode As New TreeNode(ITUNES_ADJUST, 0, 0)
+        Dim iTunesNode As New TreeNode(ITUNES_TEXT, 0, 0)
         iTunesNode.ForeColor = Color.FromName(NodeUnselectedColour)
-        iTunesNode.Tag = ITUNES_ADJUST
+        iTunesNode.Tag = ITUNES_TEXT
 
 
         ' get the "My Music" folder
@@ -189,7 +189,7 @@ Partial Public Class Form1
         Loop
 
         If entries > 0 Then
-            iTunesNode.Text = ITUNES_ADJUST & "  [" & entries & " entries in iTunes]"
+            iTunesNode.Text = ITUNES_TEXT & "  [" & entries & " entries in iTunes]"
         End If
 
         ' import any playlists

@@ -42,10 +42,10 @@ Partial Public Class Form1
     Private l As Integer
     Private m As Integer
     Private s As Short
-    Private at As Single
-    Private au As Single
-    Private av As Single
-    Private aw As Single
+    Private sngPosition As Single
+    Private sngVolume As Single
+    Private sngPercent1 As Single
+    Private sngPercent2 As Single
 
 #End Region
 
@@ -209,7 +209,7 @@ Partial Public Class Form1
             If Mp3Tag1.ForeColor.ToString <> sColourUnselected Then Mp3Tag1.ForeColor = Drawing.Color.FromName(sColourUnselected)
             If bNextQueued = False Then
                 ' Compare before assigning so an unchanged caption is not reassigned every tick.
-                If GroupBox1.Text <> DECK1_ADJUST Then GroupBox1.Text = DECK1_ADJUST
+                If GroupBox1.Text <> DECK1_TEXT Then GroupBox1.Text = DECK1_TEXT
                 If Mp3Tag1.Text <> "" Then Mp3Tag1.Text = ""
                 If BPM1.Visible = True Then BPM1.Visible = False
             End If
@@ -218,7 +218,7 @@ Partial Public Class Form1
             If GroupBox2.ForeColor.ToString <> sColourUnselected Then GroupBox2.ForeColor = Drawing.Color.FromName(sColourUnselected)
             If Mp3Tag2.ForeColor.ToString <> sColourUnselected Then Mp3Tag2.ForeColor = Drawing.Color.FromName(sColourUnselected)
             If bNextQueued = False Then
-                If GroupBox2.Text <> DECK2_ADJUST Then GroupBox2.Text = DECK2_ADJUST
+                If GroupBox2.Text <> DECK2_TEXT Then GroupBox2.Text = DECK2_TEXT
                 If Mp3Tag2.Text <> "" Then Mp3Tag2.Text = ""
                 If BPM2.Visible = True Then BPM2.Visible = False
             End If
@@ -245,31 +245,31 @@ Partial Public Class Form1
         ' (fade seconds * 1000 / interval ms); a 5 s fade with a 100 ms interval takes 5000 / 100
         ' = 50 ticks at 2 per tick.
         If bFadingOut2 = True Then
-            Bass.BASS_ChannelGetAttributes(hDeck1, 0, au, 0)
+            Bass.BASS_ChannelGetAttributes(hDeck1, 0, sngVolume, 0)
             ' A step that would pass 100 is replaced by setting exactly 100; a volume already at
             ' 100 is left alone.
-            If au <= 100 And Int(au) + CSng(100 / ((FaderValueBar.Value * 1000) / Timer1.Interval)) <= 100 Then
+            If sngVolume <= 100 And Int(sngVolume) + CSng(100 / ((FaderValueBar.Value * 1000) / Timer1.Interval)) <= 100 Then
                 ' -1 and -101 leave frequency and pan as they are, so only the volume changes.
-                Bass.BASS_ChannelSetAttributes(hDeck1, -1, au + CSng(100 / ((FaderValueBar.Value * 1000) / Timer1.Interval)), -101)
-            ElseIf au < 100 Then
+                Bass.BASS_ChannelSetAttributes(hDeck1, -1, sngVolume + CSng(100 / ((FaderValueBar.Value * 1000) / Timer1.Interval)), -101)
+            ElseIf sngVolume < 100 Then
                 Bass.BASS_ChannelSetAttributes(hDeck1, -1, 100, -101)
             End If
         End If
         If bFadingOut1 = True Then
-            Bass.BASS_ChannelGetAttributes(hDeck2, 0, au, 0)
-            If au <= 100 And Int(au) + CSng(100 / ((FaderValueBar.Value * 1000) / Timer1.Interval)) <= 100 Then
-                Bass.BASS_ChannelSetAttributes(hDeck2, -1, au + CSng(100 / ((FaderValueBar.Value * 1000) / Timer1.Interval)), -101)
-            ElseIf au < 100 Then
+            Bass.BASS_ChannelGetAttributes(hDeck2, 0, sngVolume, 0)
+            If sngVolume <= 100 And Int(sngVolume) + CSng(100 / ((FaderValueBar.Value * 1000) / Timer1.Interval)) <= 100 Then
+                Bass.BASS_ChannelSetAttributes(hDeck2, -1, sngVolume + CSng(100 / ((FaderValueBar.Value * 1000) / Timer1.Interval)), -101)
+            ElseIf sngVolume < 100 Then
                 Bass.BASS_ChannelSetAttributes(hDeck2, -1, 100, -101)
             End If
         End If
 
         ' A paused deck is not advanced, freed or crossfaded.
         If hDeck1 <> 0 And bPaused = False Then
-            at = Helper.BASS_ChannelGetPositionSeconds(hDeck1)
+            sngPosition = Helper.BASS_ChannelGetPositionSeconds(hDeck1)
             ' A deck counts as finished when its channel has stopped or the position reaches
             ' lDuration1.
-            If Bass.BASS_ChannelIsActive(hDeck1) = 0 Or at >= lDuration1 Then
+            If Bass.BASS_ChannelIsActive(hDeck1) = 0 Or sngPosition >= lDuration1 Then
                 ' DSP effects are removed while the handle is still valid, before StreamFree.
                 If bReverb1 = True Then Bass.BASS_FX_DSP_Remove(hDeck1, BASS_FX_DSPTYPE.BASS_FX_DSP_REVERB)
                 If bEcho11 = True Then Bass.BASS_FX_DSP_Remove(hDeck1, BASS_FX_DSPTYPE.BASS_FX_DSP_ECHO)
@@ -281,7 +281,7 @@ Partial Public Class Form1
                 If bWah1 = True Then Bass.BASS_FX_DSP_Remove(hDeck1, BASS_FX_DSPTYPE.BASS_FX_DSP_AUTOWAH)
                 Bass.BASS_ChannelStop(hDeck1)
                 Bass.BASS_StreamFree(hDeck1)
-                GroupBox1.Text = DECK1_ADJUST
+                GroupBox1.Text = DECK1_TEXT
                 Mp3Tag1.Text = ""
                 BPM1.Visible = False
                 Start1.Text = ""
@@ -306,32 +306,32 @@ Partial Public Class Form1
                 Catch ex As Exception
                 End Try
             Else
-                If at >= 0 Then
+                If sngPosition >= 0 Then
                     ' Deck artwork gives way to the visualiser after 10 s, unless the deck is
                     ' fading out.
-                    If bFadingOut1 = False And at > 10 And pbDeck1.Visible = True Then
+                    If bFadingOut1 = False And sngPosition > 10 And pbDeck1.Visible = True Then
                         If pbDeck1.Visible = True Then pbDeck1.Visible = False
                         If Visual1.Visible = False Then Visual1.Visible = True
                     End If
                     ' With lDuration1 of zero the division gives infinity or NaN, and the range
                     ' check skips the update.
-                    av = at * 100 / lDuration1
-                    If av >= 0 And av <= 100 Then TrackBar1.Value = CInt(av)
-                    ' With at = 125.4 and lDuration1 = 200 this shows "2m05s" elapsed and "1m15s"
+                    sngPercent1 = sngPosition * 100 / lDuration1
+                    If sngPercent1 >= 0 And sngPercent1 <= 100 Then TrackBar1.Value = CInt(sngPercent1)
+                    ' With sngPosition = 125.4 and lDuration1 = 200 this shows "2m05s" elapsed and "1m15s"
                     ' left, because Format rounds the seconds.
-                    Start1.Text = Format(Int(at / 60.0), "###0") & "m" & Format(at Mod 60, "#00") & "s"
-                    End1.Text = Format(Int((lDuration1 - at) / 60), "###0") & "m" & Format((lDuration1 - at) Mod 60, "#00") & "s"
+                    Start1.Text = Format(Int(sngPosition / 60.0), "###0") & "m" & Format(sngPosition Mod 60, "#00") & "s"
+                    End1.Text = Format(Int((lDuration1 - sngPosition) / 60), "###0") & "m" & Format((lDuration1 - sngPosition) Mod 60, "#00") & "s"
                     If bFadingOut1 = False Then
                         ' Crossfade starts once the remaining time is within the fade length plus
                         ' one second; a 5 s fade on a 200 s track triggers at 194 s. Nothing
                         ' happens if GetNextTrack leaves sNextPlay empty.
-                        If CDec(lDuration1 - at) <= FaderValueBar.Value + 1 Then
+                        If CDec(lDuration1 - sngPosition) <= FaderValueBar.Value + 1 Then
                             GetNextTrack(False, False)
                             If Len(sNextPlay) > 0 Then CrossFade_1_to_2()
                         Else
                             ' In the last 20 s a faint reading also starts the crossfade; with a
                             ' threshold of 1 the first faint tick is enough.
-                            If lDuration1 - at < FAINT_ADJUST Then
+                            If lDuration1 - sngPosition < FAINT_ADJUST Then
                                 If Helper.SoundsFaint(hDeck1) Then lFaint1 += 1
                                 Debug.WriteLine("lFaint1=" & lFaint1)
                                 If lFaint1 >= 1 Then
@@ -348,8 +348,8 @@ Partial Public Class Form1
         ' Same handling for deck 2, with its own effect flags and the crossfade in the other
         ' direction.
         If hDeck2 <> 0 And bPaused = False Then
-            at = Helper.BASS_ChannelGetPositionSeconds(hDeck2)
-            If Bass.BASS_ChannelIsActive(hDeck2) = 0 Or at >= lDuration2 Then
+            sngPosition = Helper.BASS_ChannelGetPositionSeconds(hDeck2)
+            If Bass.BASS_ChannelIsActive(hDeck2) = 0 Or sngPosition >= lDuration2 Then
                 If bReverb2 = True Then Bass.BASS_FX_DSP_Remove(hDeck2, BASS_FX_DSPTYPE.BASS_FX_DSP_REVERB)
                 If bEcho21 = True Then Bass.BASS_FX_DSP_Remove(hDeck2, BASS_FX_DSPTYPE.BASS_FX_DSP_ECHO)
                 If bEcho22 = True Then Bass.BASS_FX_DSP_Remove(hDeck2, BASS_FX_DSPTYPE.BASS_FX_DSP_ECHO2)
@@ -360,7 +360,7 @@ Partial Public Class Form1
                 If bWah2 = True Then Bass.BASS_FX_DSP_Remove(hDeck2, BASS_FX_DSPTYPE.BASS_FX_DSP_AUTOWAH)
                 Bass.BASS_ChannelStop(hDeck2)
                 Bass.BASS_StreamFree(hDeck2)
-                GroupBox2.Text = DECK2_ADJUST
+                GroupBox2.Text = DECK2_TEXT
                 Mp3Tag2.Text = ""
                 BPM2.Visible = False
                 Start2.Text = ""
@@ -382,21 +382,21 @@ Partial Public Class Form1
                 Catch ex As Exception
                 End Try
             Else
-                If at >= 0 Then
-                    If bFadingOut2 = False And at > 10 And pbDeck2.Visible = True Then
+                If sngPosition >= 0 Then
+                    If bFadingOut2 = False And sngPosition > 10 And pbDeck2.Visible = True Then
                         If pbDeck2.Visible = True Then pbDeck2.Visible = False
                         If Visual2.Visible = False Then Visual2.Visible = True
                     End If
-                    aw = at * 100 / lDuration2
-                    If aw >= 0 And aw <= 100 Then TrackBar2.Value = CInt(aw)
-                    Start2.Text = Format(Int(at / 60.0), "###0") & "m" & Format(at Mod 60, "#00") & "s"
-                    End2.Text = Format(Int((lDuration2 - at) / 60), "###0") & "m" & Format((lDuration2 - at) Mod 60, "#00") & "s"
+                    sngPercent2 = sngPosition * 100 / lDuration2
+                    If sngPercent2 >= 0 And sngPercent2 <= 100 Then TrackBar2.Value = CInt(sngPercent2)
+                    Start2.Text = Format(Int(sngPosition / 60.0), "###0") & "m" & Format(sngPosition Mod 60, "#00") & "s"
+                    End2.Text = Format(Int((lDuration2 - sngPosition) / 60), "###0") & "m" & Format((lDuration2 - sngPosition) Mod 60, "#00") & "s"
                     If bFadingOut2 = False Then
-                        If CDec(lDuration2 - at) <= FaderValueBar.Value + 1 Then
+                        If CDec(lDuration2 - sngPosition) <= FaderValueBar.Value + 1 Then
                             GetNextTrack(False, False)
                             If Len(sNextPlay) > 0 Then CrossFade_2_to_1()
                         Else
-                            If lDuration2 - at < FAINT_ADJUST Then
+                            If lDuration2 - sngPosition < FAINT_ADJUST Then
                                 If Helper.SoundsFaint(hDeck2) Then lFaint2 += 1
                                 Debug.WriteLine("lFaint2=" & lFaint2)
                                 If lFaint2 >= 1 Then

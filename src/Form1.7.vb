@@ -43,7 +43,7 @@ Partial Public Class Form1
         Catch ex As Exception
         End Try
         AppendLog("Started - " & System.AppDomain.CurrentDomain.BaseDirectory)
-        sTitle = TITLE_ADJUST
+        sTitle = TITLE_TEXT
 
         Timer1.Enabled = False
         Timer2.Enabled = False
@@ -62,7 +62,7 @@ Partial Public Class Form1
         TreeView1.CheckBoxes = True
         ' The default "\" separator also occurs inside file paths, while "*" cannot appear in a
         ' Windows file name, so node paths split cleanly.
-        TreeView1.PathSeparator = TREEVIEW_ADJUST
+        TreeView1.PathSeparator = TREEVIEW_SEPARATOR
 
         FaderValueBar.Value = CROSSFADE_DEFAULT
         mnuSoundAuto.Checked = True

@@ -86,14 +86,14 @@ Partial Public Class Form1
                     AppendLog("Saving File - " & tmpNode.Tag)
                     PrintLine(2, "FILE=" & tmpNode.Tag)
                 Else
-                    ' The prefix lengths 8 and 11 must equal the lengths of AUDIOCD_ADJUST and
-                    ' DRAGDROP_ADJUST, or these comparisons can never match. Nodes that match any
+                    ' The prefix lengths 8 and 11 must equal the lengths of AUDIOCD_TEXT and
+                    ' DRAGDROP_TEXT, or these comparisons can never match. Nodes that match any
                     ' entry here are not saved at all.
-                    If Strings.Left(tmpNode.Tag, 8) <> AUDIOCD_ADJUST And _
-                    Strings.Left(tmpNode.Tag, 11) <> DRAGDROP_ADJUST And _
-                    tmpNode.Tag <> WMP_ADJUST And _
+                    If Strings.Left(tmpNode.Tag, 8) <> AUDIOCD_TEXT And _
+                    Strings.Left(tmpNode.Tag, 11) <> DRAGDROP_TEXT And _
+                    tmpNode.Tag <> WMP_TEXT And _
                     InStr(tmpNode.Tag, WMP_IMPORT) = 0 And _
-                    tmpNode.Tag <> ITUNES_ADJUST And _
+                    tmpNode.Tag <> ITUNES_TEXT And _
                     InStr(tmpNode.Tag, ITUNES_IMPORT) = 0 Then
                         AppendLog("Saving Folder - " & tmpNode.Tag)
                         PrintLine(2, "FOLDER=" & tmpNode.Tag)
@@ -106,11 +106,11 @@ Partial Public Class Form1
                         AppendLog("Saving File - " & tmpNode.Tag)
                         PrintLine(2, "FILE=" & tmpNode.Tag)
                     Else
-                        If Strings.Left(tmpNode.Tag, 8) <> AUDIOCD_ADJUST And _
-                        Strings.Left(tmpNode.Tag, 11) <> DRAGDROP_ADJUST And _
-                        tmpNode.Tag <> WMP_ADJUST And _
+                        If Strings.Left(tmpNode.Tag, 8) <> AUDIOCD_TEXT And _
+                        Strings.Left(tmpNode.Tag, 11) <> DRAGDROP_TEXT And _
+                        tmpNode.Tag <> WMP_TEXT And _
                         InStr(tmpNode.Tag, WMP_IMPORT) = 0 And _
-                        tmpNode.Tag <> ITUNES_ADJUST And _
+                        tmpNode.Tag <> ITUNES_TEXT And _
                         InStr(tmpNode.Tag, ITUNES_IMPORT) = 0 Then
                             AppendLog("Saving Folder - " & tmpNode.Tag)
                             PrintLine(2, "FOLDER=" & tmpNode.Tag)

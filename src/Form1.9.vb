@@ -16,14 +16,14 @@ Partial Public Class Form1
     ''' one child per audio track.
     ''' </summary>
     Public Sub AddCD(ByVal drive As Integer)
-        Dim sDriveLetter, sTitle As String
+        Dim sTrackName, sTitle As String
         Dim TotalCDTracks As Integer
         Dim iCurrent As Integer = 0
         Dim i As Integer
-        Dim iMin As Integer
+        Dim iLength As Integer
         Dim sVolumeName As String
         Dim sVolumeDescription As String
-        Dim sLetter As Integer
+        Dim iLetter As Integer
 
         Dim oNode As TreeNode
 
@@ -41,16 +41,16 @@ Partial Public Class Form1
             iCurrent = drive
             ' iCD must have room for every drive index used here. RemoveCDs writes indices 0 to 9.
             iCD(iCurrent) = Bass.BASS_CD_IsReady(iCurrent)
-            sLetter = Bass.BASS_CD_GetDriveLetter(iCurrent)
-            If sLetter <> -1 Then
+            iLetter = Bass.BASS_CD_GetDriveLetter(iCurrent)
+            If iLetter <> -1 Then
                 ' 65 is the character code of "A", so drive letter index 3 gives "D:\".
-                sVolumeName = Chr(sLetter + 65) & ":\"
+                sVolumeName = Chr(iLetter + 65) & ":\"
             Else
                 sVolumeName = ":\"
             End If
             ' Built exactly as in the loop below, so that it matches the Tag of this drive's node.
             sTitle = Trim$(Marshal.PtrToStringAnsi(Bass.BASS_CD_GetDriveDescription(iCurrent)))
-            sTitle = AUDIOCD_ADJUST & Space(1) & sVolumeName & " is a " & sTitle
+            sTitle = AUDIOCD_TEXT & Space(1) & sVolumeName & " is a " & sTitle
             SearchTree(sTitle, True)
         End If
 
@@ -70,13 +70,13 @@ Partial Public Class Form1
                 bSortMusic = TreeView1.Sorted
                 TreeView1.Sorted = False
 
-                sLetter = Bass.BASS_CD_GetDriveLetter(iCurrent)
-                If sLetter <> -1 Then
-                    sVolumeName = Chr(sLetter + 65) & ":\"
+                iLetter = Bass.BASS_CD_GetDriveLetter(iCurrent)
+                If iLetter <> -1 Then
+                    sVolumeName = Chr(iLetter + 65) & ":\"
                 Else
                     sVolumeName = ":\"
                 End If
-                sTitle = AUDIOCD_ADJUST & Space(1) & sVolumeName & " is a " & sTitle
+                sTitle = AUDIOCD_TEXT & Space(1) & sVolumeName & " is a " & sTitle
 
                 TotalCDTracks = 0
                 If Bass.BASS_CD_IsReady(iCurrent) Then
@@ -106,22 +106,22 @@ Partial Public Class Form1
 
                 For i = 0 To TotalCDTracks - 1 ' for each track
 
-                    sDriveLetter = "Track" & Format$(i + 1, "00")
-                    sTitle = Format$(i + 1, "00") & " - " & sDriveLetter
-                    iMin = Bass.BASS_CD_GetTrackLength(iCurrent, i)
+                    sTrackName = "Track" & Format$(i + 1, "00")
+                    sTitle = Format$(i + 1, "00") & " - " & sTrackName
+                    iLength = Bass.BASS_CD_GetTrackLength(iCurrent, i)
                     ' A track whose length is zero or negative gets no node at all.
-                    If iMin > 0 Then
+                    If iLength > 0 Then
                         ' CD audio is 44100 samples a second, 16-bit stereo, so 176400 bytes make
                         ' one second. For example, 42336000 bytes give 240 seconds, shown as "
                         ' [4m00s]". A track that rounds to zero seconds gets no duration text.
-                        iMin = CInt(Bass.BASS_CD_GetTrackLength(iCurrent, i) / 176400)
-                        If iMin > 0 Then
-                            sVolumeDescription = "  [" & Format$(Int(iMin / 60), "###0") & "m" & Format$(iMin Mod 60, "#00") & "s]"
+                        iLength = CInt(Bass.BASS_CD_GetTrackLength(iCurrent, i) / 176400)
+                        If iLength > 0 Then
+                            sVolumeDescription = "  [" & Format$(Int(iLength / 60), "###0") & "m" & Format$(iLength Mod 60, "#00") & "s]"
                         Else
                             sVolumeDescription = ""
                         End If
                         oNode.Nodes.Add(New TreeNode(sTitle & sVolumeDescription, 1, 1))
-                        oNode.LastNode.Tag = sVolumeName & sDriveLetter & ".cda"
+                        oNode.LastNode.Tag = sVolumeName & sTrackName & ".cda"
                         oNode.LastNode.ForeColor = Color.FromName(NodeUnselectedColour)
                     End If
                 Next
@@ -148,7 +148,7 @@ Partial Public Class Form1
         AppendLog("RemoveCDs()")
 
         Dim i As Integer
-        Dim iLen As Integer
+        Dim iLetter As Integer
         Dim sTitle As String
         Dim sVolumeName As String
 
@@ -157,13 +157,13 @@ Partial Public Class Form1
             sTitle = Marshal.PtrToStringAnsi(Bass.BASS_CD_GetDriveDescription(i))
             sTitle = Trim$(sTitle)
             If Len(sTitle) > 0 Then
-                iLen = Bass.BASS_CD_GetDriveLetter(i)
-                If iLen <> -1 Then
-                    sVolumeName = Chr(iLen + 65) & ":\"
+                iLetter = Bass.BASS_CD_GetDriveLetter(i)
+                If iLetter <> -1 Then
+                    sVolumeName = Chr(iLetter + 65) & ":\"
                 Else
                     sVolumeName = ":\"
                 End If
-                sTitle = AUDIOCD_ADJUST & Space(1) & sVolumeName & " is a " & sTitle
+                sTitle = AUDIOCD_TEXT & Space(1) & sVolumeName & " is a " & sTitle
                 SearchTree(sTitle, True)
             End If
         Next

@@ -13,7 +13,7 @@ Partial Public Class Form1
 #Region "CONSTANTS"
     ' CONSTANTS
 
-    Private Const TITLE_ADJUST As String = "Digital Music Jukebox v1.2 © 2007 R.Soltavo"
+    Private Const TITLE_TEXT As String = "Digital Music Jukebox v1.2 © 2007 R.Soltavo"
 
     ' The flags of the streams that are played: freed when they stop, with float samples
     Private Const MP3STREAM_ADJUST As Int32 = BASSFlag.BASS_STREAM_AUTOFREE Or BASSFlag.BASS_SAMPLE_FLOAT
@@ -26,7 +26,7 @@ Partial Public Class Form1
     Private Const SOUND_VOLUME As Int32 = 50
     Private Const CROSSFADE_DEFAULT As Int32 = 4
     Private Const FADEIN_ADJUST As Int32 = 30
-    Private Const AUDIOCD_ADJUST As String = "Audio CD"
+    Private Const AUDIOCD_TEXT As String = "Audio CD"
 
     ''' <summary>
     ''' The three leading line breaks put "Record" on the fourth line of the text; removing them
@@ -34,15 +34,15 @@ Partial Public Class Form1
     ''' </summary>
     Private Const RECORD_TEXT As String = vbCrLf & vbCrLf & vbCrLf & "Record"
 
-    Private Const TREEVIEW_ADJUST As String = "*"
+    Private Const TREEVIEW_SEPARATOR As String = "*"
 
-    Private Const WMP_ADJUST As String = "Windows Media Player"
+    Private Const WMP_TEXT As String = "Windows Media Player"
     ''' <summary>
     ''' The leading space belongs to the value and separates the suffix from the text it follows;
     ''' trimming it would run the two together.
     ''' </summary>
     Private Const WMP_IMPORT As String = " (WindowsMediaPlayer Import)"
-    Private Const ITUNES_ADJUST As String = "iTunes"
+    Private Const ITUNES_TEXT As String = "iTunes"
     Private Const ITUNES_IMPORT As String = " (iTunes Import)"
     ''' <summary>
     ''' As a Const this is fixed at compile time, so switching the iTunes import to all tracks needs
@@ -50,14 +50,14 @@ Partial Public Class Form1
     ''' </summary>
     Private Const ITUNES_ALL As Boolean = False            ' Special feature: Import ALL tracks from iTunes?
 
-    Private Const DRAGDROP_ADJUST As String = "Drag'n'Drop"
+    Private Const DRAGDROP_TEXT As String = "Drag'n'Drop"
 
     ''' <summary>
     ''' The padding spaces inside the brackets are part of the value, so any exact comparison
     ''' against these strings must keep them.
     ''' </summary>
-    Private Const DECK1_ADJUST As String = "[  Virtual Deck 1  ]"
-    Private Const DECK2_ADJUST As String = "[  Virtual Deck 2  ]"
+    Private Const DECK1_TEXT As String = "[  Virtual Deck 1  ]"
+    Private Const DECK2_TEXT As String = "[  Virtual Deck 2  ]"
 
 #End Region
 

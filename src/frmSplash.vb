@@ -19,15 +19,15 @@ Partial Public Class frmSplash
     End Sub
 
     Private Sub frmSplash_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim sRegFileName As String
+        Dim sIniFileName As String
         Dim sRecord As String
 
         pb.BackColor = Color.Transparent
         pb.Size = New Size(500, 600)
 
-        sRegFileName = AppDomain.CurrentDomain.BaseDirectory & "Settings.ini"
-        If Len(Dir$(sRegFileName)) > 0 Then
-            FileOpen(2, sRegFileName, OpenMode.Input, OpenAccess.Read)
+        sIniFileName = AppDomain.CurrentDomain.BaseDirectory & "Settings.ini"
+        If Len(Dir$(sIniFileName)) > 0 Then
+            FileOpen(2, sIniFileName, OpenMode.Input, OpenAccess.Read)
             Do While Not EOF(2)
                 sRecord = LineInput(2)
                 ' Strips one double quote from each end, so a quoted "SPLASH=punk.gif" line still
