@@ -4,11 +4,8 @@ Partial Public Class Form1
     Private Sub mnuImportWMP_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuImportWMP.Click
 
         Dim mp0 As WMPLib.WindowsMediaPlayer = New WMPLib.WindowsMediaPlayerClass
-        Dim intCount1 As Int16
         Dim media As WMPLib.IWMPMedia
-        Dim j As Int16
 
-        intCount1 = 0
         AppendLog("mnuImportWMP_Click()")
         Cursor.Current = Cursors.WaitCursor
         TreeView1.CollapseAll()

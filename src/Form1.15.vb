@@ -85,7 +85,7 @@ Partial Public Class Form1
         For Each sp As Environment.SpecialFolder In [Enum].GetValues(GetType(Environment.SpecialFolder))
 
             ' The special folder is matched by its enum name.
-            If CType(sp, System.Enum).ToString() = "MyMusic" Then
+            If sp.ToString() = "MyMusic" Then
                 sFolder = Environment.GetFolderPath(sp)
                 Exit For
             Else

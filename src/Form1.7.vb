@@ -24,7 +24,7 @@ Partial Public Class Form1
         Dim bassinfo As New Bass.BASS_INFO
         Dim sTmp As String
 
-        Dim s, i As Integer
+        Dim s As Integer
 
         Dim st As New DateTime
         st = DateTime.Now

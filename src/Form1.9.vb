@@ -179,7 +179,6 @@ Partial Public Class Form1
 
         Dim sFileName As String
         Dim sLine As String
-        Dim oFI As FileInfo
         Dim oNode As TreeNode
         ' A Short, so more than 32767 counted entries overflows.
         Dim iCount As Short
@@ -197,7 +196,6 @@ Partial Public Class Form1
 
         If Len(Dir(m3u)) > 0 Then
 
-            oFI = New FileInfo(m3u)
             ' File number 1 is fixed, so AddM3U and AddWPL must not run while the other has it
             ' open.
             FileOpen(1, m3u, OpenMode.Input, OpenAccess.Read, OpenShare.Default)
@@ -328,7 +326,6 @@ Partial Public Class Form1
 
         Dim sFileName As String
         Dim sLine As String
-        Dim oFI As FileInfo
         Dim oNode As TreeNode
         Dim iCount As Short
         Dim sPath As String
@@ -345,7 +342,6 @@ Partial Public Class Form1
 
         If Len(Dir(wpl)) > 0 Then
 
-            oFI = New FileInfo(wpl)
             FileOpen(1, wpl, OpenMode.Input, OpenAccess.Read, OpenShare.Default)
 
             sFileName = Trim(Helper.getFileName(wpl))

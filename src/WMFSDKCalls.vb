@@ -124,7 +124,7 @@ Public Class WMFSDKCalls
         Dim bufferSize As UInt16
 
         Try
-            Dim index As UInt16 = Convert.ToUInt16(0)
+            Dim index As UInt16 = 0
             i = headerInfo.GetAttributeByName(index, name, pType, Nothing, bufferSize)
             success = Convert.ToInt32(i)
             If success = 0 Then
@@ -154,9 +154,9 @@ Public Class WMFSDKCalls
             Return ""
         Else
             If value.Length >= 2 Then
-                If CByte(value.GetValue(0)) = &HFE AndAlso CByte(value.GetValue(1)) = &HFF Then
+                If value(0) = &HFE AndAlso value(1) = &HFF Then
                     Return New String(System.Text.Encoding.BigEndianUnicode.GetChars(value, 2, value.Length - 2))
-                ElseIf CByte(value.GetValue(0)) = &HFF AndAlso CByte(value.GetValue(1)) = &HFE Then
+                ElseIf value(0) = &HFF AndAlso value(1) = &HFE Then
                     Return New String(System.Text.Encoding.Unicode.GetChars(value, 2, value.Length - 2))
                 Else
                     Dim charIndex As Integer
