@@ -144,7 +144,7 @@ Partial Public Class Form1
     Dim sNextPlay As String = ""
     Dim iChecked As Integer = 0
 
-    Dim bFadeImageCount As Integer = 0
+    Dim iFadeImageCount As Integer = 0
 
     Dim bBPM As Boolean = True
     Dim iSound As Integer = 0

@@ -288,7 +288,7 @@ Partial Public Class Form1
     Private i1, i2, i3, i4, i5, i6 As Integer
     Private sMax1, sMax2 As Single
     Private cVisualBackColour As String
-    Private s1, s2 As Short
+    Private iBassCount1, iBassCount2 As Short
     Private bInBetween As Boolean
     Private iRemixBeat, iRemixSound As Short
 
@@ -310,7 +310,7 @@ Partial Public Class Form1
             '
             ' === Updates the visualisation display
             '
-            s1 = 0
+            iBassCount1 = 0
             i1 = 0
             Do
                 ' Band i1 takes the FFT bins from Frequencies(i1 - 1) + 1 to Frequencies(i1), and
@@ -356,7 +356,7 @@ Partial Public Class Form1
                     ' Calculate total bass - for remix
                     '
                     If i1 >= 0 And i1 <= 6 Then
-                        s1 = s1 + 1
+                        iBassCount1 = iBassCount1 + 1
                     End If
                 End If
 
@@ -436,7 +436,7 @@ Partial Public Class Form1
             '
             ' === Updates the visualisation display
             '
-            s2 = 0
+            iBassCount2 = 0
             i4 = 0
             Do
                 If i4 = 0 Then
@@ -479,7 +479,7 @@ Partial Public Class Form1
                     ' Calculate total bass - for remix
                     '
                     If i4 >= 0 And i4 <= 6 Then
-                        s2 = s2 + 1
+                        iBassCount2 = iBassCount2 + 1
                     End If
                 End If
 

@@ -228,7 +228,7 @@ Partial Public Class Form1
             ' but if it isnt
             If bCrossfading = False Then
                 ' reset the fade image icon
-                bFadeImageCount = 0
+                iFadeImageCount = 0
 
                 ' Deck 1 takes priority. Deck 2 fades to deck 1 only when deck 1 holds no
                 ' stream.

@@ -424,7 +424,7 @@ Partial Public Class Form1
             VisualDisplay2()
             If bCrossfading = True Then
                 currentSound.Visible = Not (currentSound.Visible)
-                bFadeImageCount += 1
+                iFadeImageCount += 1
             Else
                 If currentSound.Text <> "" Then
                     currentSound.Text = ""
