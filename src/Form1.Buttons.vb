@@ -281,7 +281,7 @@ Partial Public Class Form1
             btnApplause.ForeColor = System.Drawing.Color.FromName(sColourUnselected)
             Exit Sub
         End If
-        btnApplause.ForeColor() = System.Drawing.Color.FromName("Red")
+        btnApplause.ForeColor = System.Drawing.Color.FromName("Red")
         Bass.BASS_ChannelStop(hApplause)
         Bass.BASS_StreamFree(hApplause)
         hApplause = Bass.BASS_StreamCreateFile(0, sFile, 0, 0, MP3STREAM_ADJUST)
@@ -302,7 +302,7 @@ Partial Public Class Form1
             btnCrowd.ForeColor = System.Drawing.Color.FromName(sColourUnselected)
             Exit Sub
         End If
-        btnCrowd.ForeColor() = System.Drawing.Color.FromName("Red")
+        btnCrowd.ForeColor = System.Drawing.Color.FromName("Red")
         Bass.BASS_ChannelStop(hCrowd)
         Bass.BASS_StreamFree(hCrowd)
         hCrowd = Bass.BASS_StreamCreateFile(0, sFile, 0, 0, MP3STREAM_ADJUST)
@@ -316,7 +316,7 @@ Partial Public Class Form1
 
         ' Scratches 01 to 03 set iScratch to 2; scratches 11 to 15 set it to 10.
         iScratch = 2
-        btnScratch01.ForeColor() = System.Drawing.Color.FromName("Red")
+        btnScratch01.ForeColor = System.Drawing.Color.FromName("Red")
         ' Passing 1 plays the sample from its start on every click. The handle is created
         ' elsewhere.
         Bass.BASS_ChannelPlay(hScratch01, 1)
@@ -326,7 +326,7 @@ Partial Public Class Form1
     Private Sub btnScratch02_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnScratch02.Click
 
         iScratch = 2
-        btnScratch02.ForeColor() = System.Drawing.Color.FromName("Red")
+        btnScratch02.ForeColor = System.Drawing.Color.FromName("Red")
         Bass.BASS_ChannelPlay(hScratch02, 1)
 
     End Sub
@@ -334,7 +334,7 @@ Partial Public Class Form1
     Private Sub btnScratch03_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnScratch03.Click
 
         iScratch = 2
-        btnScratch03.ForeColor() = System.Drawing.Color.FromName("Red")
+        btnScratch03.ForeColor = System.Drawing.Color.FromName("Red")
         Bass.BASS_ChannelPlay(hScratch03, 1)
 
     End Sub
@@ -342,7 +342,7 @@ Partial Public Class Form1
     Private Sub btnScratch11_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnScratch11.Click
 
         iScratch = 10
-        btnScratch11.ForeColor() = System.Drawing.Color.FromName("Red")
+        btnScratch11.ForeColor = System.Drawing.Color.FromName("Red")
         Bass.BASS_ChannelPlay(hScratch11, 1)
 
     End Sub
@@ -350,7 +350,7 @@ Partial Public Class Form1
     Private Sub btnScratch12_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnScratch12.Click
 
         iScratch = 10
-        btnScratch12.ForeColor() = System.Drawing.Color.FromName("Red")
+        btnScratch12.ForeColor = System.Drawing.Color.FromName("Red")
         Bass.BASS_ChannelPlay(hScratch12, 1)
 
     End Sub
@@ -358,7 +358,7 @@ Partial Public Class Form1
     Private Sub btnScratch13_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnScratch13.Click
 
         iScratch = 10
-        btnScratch13.ForeColor() = System.Drawing.Color.FromName("Red")
+        btnScratch13.ForeColor = System.Drawing.Color.FromName("Red")
         Bass.BASS_ChannelPlay(hScratch13, 1)
 
     End Sub
@@ -366,7 +366,7 @@ Partial Public Class Form1
     Private Sub btnScratch14_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnScratch14.Click
 
         iScratch = 10
-        btnScratch14.ForeColor() = System.Drawing.Color.FromName("Red")
+        btnScratch14.ForeColor = System.Drawing.Color.FromName("Red")
         Bass.BASS_ChannelPlay(hScratch14, 1)
 
     End Sub
@@ -374,7 +374,7 @@ Partial Public Class Form1
     Private Sub btnScratch15_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnScratch15.Click
 
         iScratch = 10
-        btnScratch15.ForeColor() = System.Drawing.Color.FromName("Red")
+        btnScratch15.ForeColor = System.Drawing.Color.FromName("Red")
         Bass.BASS_ChannelPlay(hScratch15, 1)
     End Sub
 
@@ -389,7 +389,7 @@ Partial Public Class Form1
             btnVinylHiss.ForeColor = System.Drawing.Color.FromName(sColourUnselected)
             Exit Sub
         End If
-        btnVinylHiss.ForeColor() = System.Drawing.Color.FromName("Red")
+        btnVinylHiss.ForeColor = System.Drawing.Color.FromName("Red")
         Bass.BASS_ChannelStop(hVinyl)
         Bass.BASS_StreamFree(hVinyl)
         hVinyl = Bass.BASS_StreamCreateFile(0, sFile, 0, 0, 4)

@@ -246,7 +246,7 @@ Partial Public Class Form1
                 ReDim Preserve sArtwork(j)
                 sArtwork(j) = file
             Next file
-            Debug.WriteLine("Artwork files=" & CStr(sArtwork.Length))
+            Debug.WriteLine("Artwork files=" & sArtwork.Length)
             If UBound(sArtwork) > 0 Then
                 If pArtwork.Image IsNot Nothing Then pArtwork.Image.Dispose()
                 pArtwork.Image = Image.FromFile(sArtwork(1))

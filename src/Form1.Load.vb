@@ -125,14 +125,14 @@ Partial Public Class Form1
 
         ' initialize default output device
         If Bass.BASS_Init(-1, 44100, 0, 0, 0) = 0 Then
-            AppendLog("BASS_Init error - " & CStr(Bass.BASS_ErrorGetCode))
-            MsgBox("BASS_Init error=" & CStr(Bass.BASS_ErrorGetCode), MsgBoxStyle.Critical, sTitle)
+            AppendLog("BASS_Init error - " & Bass.BASS_ErrorGetCode)
+            MsgBox("BASS_Init error=" & Bass.BASS_ErrorGetCode, MsgBoxStyle.Critical, sTitle)
             Exit Sub
         End If
 
         If Bass.BASS_Start = 0 Then
-            AppendLog("BASS_Start error - " & CStr(Bass.BASS_ErrorGetCode))
-            MsgBox("BASS_Start error=" & CStr(Bass.BASS_ErrorGetCode), MsgBoxStyle.Critical, sTitle)
+            AppendLog("BASS_Start error - " & Bass.BASS_ErrorGetCode)
+            MsgBox("BASS_Start error=" & Bass.BASS_ErrorGetCode, MsgBoxStyle.Critical, sTitle)
             Exit Sub
         End If
 
@@ -148,15 +148,15 @@ Partial Public Class Form1
 
         sTmp = System.AppDomain.CurrentDomain.BaseDirectory & "BASS Dlls\bass_cd.dll"
         If Bass.BASS_PluginLoad(sTmp, 0) = 0 Then
-            AppendLog("BASS_PluginLoad 'BASS Dlls\bass_cd.dll' error - " & CStr(Bass.BASS_ErrorGetCode))
-            MsgBox("BASS_PluginLoad 'BASS Dlls\bass_cd.dll' error=" & CInt(Bass.BASS_ErrorGetCode), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, sTitle)
+            AppendLog("BASS_PluginLoad 'BASS Dlls\bass_cd.dll' error - " & Bass.BASS_ErrorGetCode)
+            MsgBox("BASS_PluginLoad 'BASS Dlls\bass_cd.dll' error=" & Bass.BASS_ErrorGetCode, MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, sTitle)
             Exit Sub
         End If
 
         sTmp = System.AppDomain.CurrentDomain.BaseDirectory & "BASS Dlls\bass_wma.dll"
         If Bass.BASS_PluginLoad(sTmp, 0) = 0 Then
-            AppendLog("BASS_PluginLoad 'BASS Dlls\bass_wma.dll' error - " & CStr(Bass.BASS_ErrorGetCode))
-            MsgBox("BASS_PluginLoad 'BASS Dlls\bass_wma.dll' error=" & CInt(Bass.BASS_ErrorGetCode), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, sTitle)
+            AppendLog("BASS_PluginLoad 'BASS Dlls\bass_wma.dll' error - " & Bass.BASS_ErrorGetCode)
+            MsgBox("BASS_PluginLoad 'BASS Dlls\bass_wma.dll' error=" & Bass.BASS_ErrorGetCode, MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, sTitle)
             Exit Sub
         End If
 
