@@ -3,25 +3,25 @@ Partial Public Class Form1
 
     Private Sub mnuImportWMP_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuImportWMP.Click
 
-        Dim mp0 As WMPLib.WindowsMediaPlayer = New WMPLib.WindowsMediaPlayerClass
+        Dim player As WMPLib.WindowsMediaPlayer = New WMPLib.WindowsMediaPlayerClass
         Dim media As WMPLib.IWMPMedia
 
         AppendLog("mnuImportWMP_Click()")
         Cursor.Current = Cursors.WaitCursor
         TreeView1.CollapseAll()
-        Dim pc As WMPLib.IWMPPlaylist = mp0.mediaCollection.getAll()
+        Dim mediaList As WMPLib.IWMPPlaylist = player.mediaCollection.getAll()
         ' Removes an earlier node tagged WMP_TEXT, if there is one, before the collection is
         ' walked.
         SearchTree(WMP_TEXT, True)
         ' SearchTree puts the cursor back to Default when it finds nothing, so the wait cursor is
         ' set again here.
         Cursor.Current = Cursors.WaitCursor
-        Dim tv As New TreeNode(WMP_TEXT, 0, 0)
-        tv.ForeColor = System.Drawing.Color.FromName(NodeUnselectedColour)
-        tv.Tag = WMP_TEXT
-        For k As Integer = 0 To (pc.count - 1)
+        Dim oNode As New TreeNode(WMP_TEXT, 0, 0)
+        oNode.ForeColor = System.Drawing.Color.FromName(NodeUnselectedColour)
+        oNode.Tag = WMP_TEXT
+        For k As Integer = 0 To (mediaList.count - 1)
             ' Get the file at index k.
-            media = pc.Item(k)
+            media = mediaList.Item(k)
             ' Only items that either attribute atom marks as a playlist are taken; everything else
             ' is ignored.
             If media.getItemInfoByAtom(53) = "playlist" Or media.getItemInfoByAtom(26) = "playlist" Then

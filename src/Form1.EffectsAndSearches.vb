@@ -220,7 +220,7 @@ Partial Public Class Form1
         Dim j As Integer = 0
         Dim artworkName() As String
         Dim file As String
-        Dim sShortName As String
+        Dim sTrackFolder As String
         'Click next/prev, or play new track?
         If mnuArtwork.Checked = False Or pb.Visible = True Then Exit Sub
         ' A CD track's folder is only its drive, ":\" when the drive has no letter: no artwork.
@@ -231,8 +231,8 @@ Partial Public Class Form1
             iArtwork = 0
             ' sNameShort1 must occur inside sNameFull1. Otherwise InStr returns 0, Left gets a
             ' length of -1, and it throws.
-            sShortName = Strings.Left(sNameFull1, InStr(sNameFull1, sNameShort1) - 1)
-            Debug.WriteLine(sShortName)
+            sTrackFolder = Strings.Left(sNameFull1, InStr(sNameFull1, sNameShort1) - 1)
+            Debug.WriteLine(sTrackFolder)
             artworkName = Directory.GetFiles(dir, "*.jpg")
             For Each file In artworkName
                 j += 1
@@ -409,17 +409,17 @@ Partial Public Class Form1
     Private Sub btnLyricsFreak_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnLyricsFreak.Click
         If hDeck1 = 0 And hDeck2 = 0 Then Exit Sub
         AppendLog("btnLyricsFreak_Click")
-        Dim q As String
+        Dim sInitial As String
         Dim p As New Process
         p.StartInfo.FileName = Helper.Browser("C:\Program Files\Internet Explorer\iexplore.exe")
         If hDeck1 <> 0 Then
             ' The first letter keeps its case and becomes its own path segment. "Pink Floyd" gives
             ' "/P/pink%20floyd". An empty artist gives an empty segment.
-            q = Strings.Left(sArtist1, 1)
-            p.StartInfo.Arguments = "http://www.lyricsfreak.com/" & Uri.EscapeDataString(q & "") & "/" & Uri.EscapeDataString(LCase(sArtist1) & "")
+            sInitial = Strings.Left(sArtist1, 1)
+            p.StartInfo.Arguments = "http://www.lyricsfreak.com/" & Uri.EscapeDataString(sInitial & "") & "/" & Uri.EscapeDataString(LCase(sArtist1) & "")
         Else
-            q = Strings.Left(sArtist2, 1)
-            p.StartInfo.Arguments = "http://www.lyricsfreak.com/" & Uri.EscapeDataString(q & "") & "/" & Uri.EscapeDataString(LCase(sArtist2) & "")
+            sInitial = Strings.Left(sArtist2, 1)
+            p.StartInfo.Arguments = "http://www.lyricsfreak.com/" & Uri.EscapeDataString(sInitial & "") & "/" & Uri.EscapeDataString(LCase(sArtist2) & "")
         End If
         p.StartInfo.UseShellExecute = True
         p.StartInfo.ErrorDialog = False

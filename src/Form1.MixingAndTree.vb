@@ -635,7 +635,7 @@ Partial Public Class Form1
         Dim iCount As Integer = 0
         Dim myFiles() As String
         Dim i As Integer
-        Dim tv As TreeNode
+        Dim oNode As TreeNode
 
         If Not e.Data.GetDataPresent(DataFormats.FileDrop) Then
             Exit Sub
@@ -656,10 +656,10 @@ Partial Public Class Form1
 
             Cursor.Current = Cursors.WaitCursor
 
-            tv = New TreeNode(DRAGDROP_TEXT, 0, 0)
-            tv.ForeColor = Color.FromName(NodeSelectedColour)
-            tv.Tag = DRAGDROP_TEXT
-            tv.Checked = True
+            oNode = New TreeNode(DRAGDROP_TEXT, 0, 0)
+            oNode.ForeColor = Color.FromName(NodeSelectedColour)
+            oNode.Tag = DRAGDROP_TEXT
+            oNode.Checked = True
 
             ' This is a substring test, so ".mp3" anywhere in the lowercased path passes. Other
             ' files are skipped silently.
@@ -678,27 +678,27 @@ Partial Public Class Form1
 
                     iCount = iCount + 1
                     If iCount = 1 Then
-                        TreeView1.Nodes.Add(tv)
-                        tv.ForeColor = Color.FromName(NodeSelectedColour)
+                        TreeView1.Nodes.Add(oNode)
+                        oNode.ForeColor = Color.FromName(NodeSelectedColour)
                     End If
 
                     If mnuFullFilePaths.Checked = True Then
-                        tv.Nodes.Add(New TreeNode(myFiles(i), 1, 1))
+                        oNode.Nodes.Add(New TreeNode(myFiles(i), 1, 1))
                     Else
-                        tv.Nodes.Add(New TreeNode(Helper.getFileName(myFiles(i)), 1, 1))
+                        oNode.Nodes.Add(New TreeNode(Helper.getFileName(myFiles(i)), 1, 1))
                     End If
-                    tv.LastNode.Tag = myFiles(i)
-                    tv.LastNode.ForeColor = Color.FromName(NodeSelectedColour)
-                    tv.LastNode.Checked = True
+                    oNode.LastNode.Tag = myFiles(i)
+                    oNode.LastNode.ForeColor = Color.FromName(NodeSelectedColour)
+                    oNode.LastNode.Checked = True
 
                     TreeView1.Sorted = bSortMusic
                     TreeView1.EndUpdate()
                 End If
             Next 'myFiles
 
-            ' When iCount is 0, tv was never added to the tree.
+            ' When iCount is 0, oNode was never added to the tree.
             If iCount > 0 Then
-                tv.Text = "Drag'n'Drop  [" & iCount & " entries]"
+                oNode.Text = "Drag'n'Drop  [" & iCount & " entries]"
             End If
 
             Call UpdateCheckCounter()

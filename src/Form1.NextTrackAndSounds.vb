@@ -269,7 +269,6 @@ Partial Public Class Form1
     Public Sub FindSounds()
 
         ' SEARCH THROUGH DIRECTORY TO FIND ALL FILES WITH CORRECT EXTENSION
-        Dim ch As String
         Dim i As Short
         Dim j As Integer
         Dim searchfilename As String
