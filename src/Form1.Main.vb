@@ -187,11 +187,11 @@ Partial Public Class Form1
     ''' DSP
     ''''''''''''''''''''''''''''''''''''''''''''
 
-    'deck1
+    'Echo 1
     Dim bEcho11 As Boolean = False
     Dim bEcho21 As Boolean = False
 
-    'deck2
+    'Echo 2
     Dim bEcho12 As Boolean = False
     Dim bEcho22 As Boolean = False
 

@@ -236,7 +236,7 @@ Partial Public Class Form1
 
     Public strComputerName As String
 
-    Public sTitle As String               ' the Textbox reference in a playlist
+    Public sTitle As String               ' the window title, also on every message box
 
     Public sStatus As String          ' current status on softwre
     Public Icon0 As Icon              ' default icon for BPM stage
@@ -255,10 +255,10 @@ Partial Public Class Form1
     ' Effects variables
     Private Const EFFECT_PRIORITY As Integer = 100
 
-    Public hRemix01 As Integer        ' Echo
-    Public hRemix02 As Integer        ' Winamp Reverb
-    Public hRemix03 As Integer        ' Fades IN
-    Public hRemix04 As Integer        ' Fades OUT
+    Public hRemix01 As Integer        ' Loops\Voice_Scream.mp3
+    Public hRemix02 As Integer        ' Loops\Voice_ScratchFresh.mp3
+    Public hRemix03 As Integer        ' Loops\Voice_Uhh.mp3
+    Public hRemix04 As Integer        ' Loops\Voice_EchoedHey.mp3
 
     Private Const BANDS As Integer = 25
     Private Const BOOST_ADJUST As Double = 0.15  ' how many decibels levels selected by 1 which are added onto lvl above
