@@ -10,8 +10,6 @@ Partial Public Class Form1
 
 #End Region
 
-    Const FAINT_ADJUST As Integer = 20
-
     ' BASS
 
     'Treeview

@@ -9,8 +9,6 @@ Imports WMPLib
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Private Const REMIX_VOLUME As Integer = 65
-
     ''' <summary>
     ''' Does nothing unless the Audio CD menu item is checked. Adds one root node per drive, with
     ''' one child per audio track.

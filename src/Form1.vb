@@ -24,8 +24,10 @@ Partial Public Class Form1
     Private Const CDSTREAM_ADJUST As Int32 = BASSFlag.BASS_STREAM_AUTOFREE Or BASSFlag.BASS_SAMPLE_FLOAT
 
     Private Const SOUND_VOLUME As Int32 = 50
+    Private Const REMIX_VOLUME As Integer = 65
     Private Const CROSSFADE_DEFAULT As Int32 = 4
     Private Const FADEIN_ADJUST As Int32 = 30
+    Const FAINT_ADJUST As Integer = 20
     Private Const AUDIOCD_TEXT As String = "Audio CD"
 
     ''' <summary>
