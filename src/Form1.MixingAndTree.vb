@@ -698,7 +698,7 @@ Partial Public Class Form1
 
             ' When iCount is 0, oNode was never added to the tree.
             If iCount > 0 Then
-                oNode.Text = "Drag'n'Drop  [" & iCount & " entries]"
+                oNode.Text = DRAGDROP_TEXT & "  [" & iCount & " entries]"
             End If
 
             Call UpdateCheckCounter()

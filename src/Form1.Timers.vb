@@ -317,8 +317,8 @@ Partial Public Class Form1
                     ' check skips the update.
                     sngPercent1 = sngPosition * 100 / lDuration1
                     If sngPercent1 >= 0 And sngPercent1 <= 100 Then TrackBar1.Value = CInt(sngPercent1)
-                    ' With sngPosition = 125.4 and lDuration1 = 200 this shows "2m05s" elapsed and "1m15s"
-                    ' left, because Format rounds the seconds.
+                    ' With sngPosition = 125.4 and lDuration1 = 200 this shows "2m05s" elapsed and
+                    ' "1m15s" left, because Format rounds the seconds.
                     Start1.Text = Format(Int(sngPosition / 60.0), "###0") & "m" & Format(sngPosition Mod 60, "#00") & "s"
                     End1.Text = Format(Int((lDuration1 - sngPosition) / 60), "###0") & "m" & Format((lDuration1 - sngPosition) Mod 60, "#00") & "s"
                     If bFadingOut1 = False Then
